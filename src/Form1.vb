@@ -5,7 +5,7 @@ Public Class Form1
     
     'globals
     Public Const VERSION As String = "0.7.5"
-    Public APP_PATH As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase) 'executing path
+    Public APP_PATH As String = IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location) 'executing path
     Dim oldTape As Bitmap
     Dim newTape As Bitmap
     Dim Trash As Bitmap

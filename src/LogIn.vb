@@ -5,7 +5,7 @@ Imports System.Text
 Imports System.IO.File
 Imports System.Security.Cryptography
 Public Class LogIn
-    Public APP_PATH As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+    Public APP_PATH As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
 
     Dim username As String
     Dim password As String
