@@ -252,7 +252,7 @@ Public Class MediaPlayer
         playerPos.Dispose()
         tmrPos.Dispose()
         player.close()
-        Runtime.InteropServices.Marshal.FinalReleaseComObject(Me.player)
+        If Runtime.InteropServices.Marshal.IsComObject(Me.player) Then Runtime.InteropServices.Marshal.FinalReleaseComObject(Me.player)
         player = Nothing
         GC.Collect()
         Me.Dispose()
