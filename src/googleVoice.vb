@@ -45,7 +45,7 @@ Public Class googleVoice
     Dim token As String = ""
     Dim rnr_se As String = ""
     Public phoneNum As String = ""
-    Dim baseUrl As String = "https://www.google.com"
+    Dim baseUrl As String = If(Environment.GetEnvironmentVariable("GV_BASE_URL"), "https://www.google.com")
     Public poom As pooAccess = New pooAccess("0", Nothing)
     Dim username As String = ""
     Public inbox As ArrayList = New ArrayList

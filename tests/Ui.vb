@@ -88,3 +88,71 @@ Public Module Ui
         Return target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)
     End Function
 End Module
+
+''' <summary>Ways into the program's screens that a user has by tapping.</summary>
+Public Module Screens
+    Public Sub MenuClick(ByVal screen As Form, ByVal text As String)
+        Dim items As New Stack(Of MenuItem)(screen.Menu.MenuItems.Cast(Of MenuItem))
+        While items.Count > 0
+            Dim item As MenuItem = items.Pop()
+            If item.Text = text Then
+                item.PerformClick()
+                Return
+            End If
+            For Each child As MenuItem In item.MenuItems
+                items.Push(child)
+            Next
+        End While
+        Throw New ArgumentException("no menu item " & text)
+    End Sub
+
+    Public Function Header(ByVal main As Form1) As String
+        Dim combo As StedySoft.SenseSDK.SenseComboControl = main.Controls.OfType(Of StedySoft.SenseSDK.SenseComboControl).Single()
+        Return combo.Items(combo.SelectedIndex).Text
+    End Function
+
+    ''' <summary>Picks an item of the main screen's header, as the user does.</summary>
+    Public Sub ChoosePage(ByVal main As Form1, ByVal index As Integer)
+        Ui.Invoke(main.Controls.OfType(Of StedySoft.SenseSDK.SenseComboControl).Single(), "Choose", index)
+    End Sub
+
+    Public Function List(ByVal screen As Control) As StedySoft.SenseSDK.SenseListControl
+        For Each child As Control In screen.Controls
+            If TypeOf child Is StedySoft.SenseSDK.SenseListControl Then Return child
+            Dim found As StedySoft.SenseSDK.SenseListControl = List(child)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The list's rows, a message row's children after it, as the user sees them opened.</summary>
+    Public Function Rows(ByVal screen As Control) As List(Of StedySoft.SenseSDK.SensePanelRow)
+        Dim all As New List(Of StedySoft.SenseSDK.SensePanelRow)
+        Dim theList As StedySoft.SenseSDK.SenseListControl = List(screen)
+        For i As Integer = 0 To theList.Count - 1
+            AddRow(all, theList.Item(i))
+        Next
+        Return all
+    End Function
+
+    Private Sub AddRow(ByVal all As List(Of StedySoft.SenseSDK.SensePanelRow), ByVal row As StedySoft.SenseSDK.SensePanelRow)
+        all.Add(row)
+        If TypeOf row Is StedySoft.SenseSDK.SensePanelMoreItem Then
+            For Each child As StedySoft.SenseSDK.SensePanelRow In CType(row, StedySoft.SenseSDK.SensePanelMoreItem).Children
+                AddRow(all, child)
+            Next
+        End If
+    End Sub
+
+    ''' <summary>The first row of the screen whose primary text or divider text is the given one.</summary>
+    Public Function Row(ByVal screen As Control, ByVal text As String, Optional ByVal after As Object = Nothing) As Object
+        Dim all As List(Of StedySoft.SenseSDK.SensePanelRow) = Rows(screen)
+        If after IsNot Nothing Then all = all.Skip(all.IndexOf(after)).ToList()
+        Return all.First(Function(r) Label(r) = text)
+    End Function
+
+    Public Function Label(ByVal row As Object) As String
+        If TypeOf row Is StedySoft.SenseSDK.SensePanelItem Or TypeOf row Is StedySoft.SenseSDK.SensePanelMoreItem Then Return row.PrimaryText
+        Return row.Text
+    End Function
+End Module
