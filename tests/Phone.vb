@@ -21,6 +21,8 @@ Public Class Phone
         File.Delete(Path.Combine(AppDir, "Settings.xml"))
         If Directory.Exists(Path.Combine(AppDir, "cache")) Then Directory.Delete(Path.Combine(AppDir, "cache"), True)
         Directory.CreateDirectory(SmsInbox)
+        ' The start command runs the program in its folder, where the dialer stand-in lies.
+        Environment.CurrentDirectory = AppDir
         Environment.SetEnvironmentVariable("POOM_CONTACTS", Path.Combine(Root, "stubs", "contacts.xml"))
         Environment.SetEnvironmentVariable("SMS_INBOX", SmsInbox)
         Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppDir, "VoiceService.exe") & """ 0 """ & Path.Combine(Root, "stubs", "VoiceService", "mailbox.xml") & """")

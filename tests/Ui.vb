@@ -35,7 +35,10 @@ Public Module Ui
         AddHandler closer.Tick, AddressOf CloseBoxes
         closer.Start()
         ready.Set()
-        Application.Run()
+        ' Exit ends the loop with Application.Exit; the next test gets it back.
+        Do
+            Application.Run()
+        Loop
     End Sub
 
     Private Sub CloseBoxes(ByVal sender As Object, ByVal e As EventArgs)
