@@ -652,7 +652,7 @@ Public Class Form1
             Dim oldZensadex As googleVoice = zensadex
 
             Try
-                zensadex = New googleVoice(username, password, zensadexNum)
+                zensadex = New googleVoice(username, password, phoneNum)
                 setHeaderText(True)
             Catch ex As Exception
                 handleError(ex)
@@ -709,7 +709,7 @@ Public Class Form1
     Public Sub autoUpdate()
         Dim newItms As Boolean = False
 
-        zensadex.getInbox(messagesToRequest, zensadex.inbox, zensadex.inboxCache, False)
+        zensadex.getInbox("voicemail", zensadex.inbox, zensadex.inboxCache, False)
 
         ' The counts add up across updates until the user answers the notification, which resets
         ' them to zero.
@@ -718,7 +718,7 @@ Public Class Form1
             newItms = True
         End If
 
-        zensadex.getInbox(messagesToRequest, zensadex.sms, zensadex.smsCache, False)
+        zensadex.getInbox("sms", zensadex.sms, zensadex.smsCache, False)
 
         If zensadex.sms.Count > 0 Then
             notifSMS += zensadex.sms.Count
