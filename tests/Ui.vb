@@ -159,3 +159,10 @@ Public Module Screens
         Return row.Text
     End Function
 End Module
+
+''' <summary>A press and a release, for controls that tell a long press from a short one.</summary>
+Public Module Presses
+    Public Sub Press(ByVal target As Control, ByVal method As String)
+        GetType(Control).GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+    End Sub
+End Module

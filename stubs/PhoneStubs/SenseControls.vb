@@ -11,6 +11,12 @@ Namespace StedySoft.SenseSDK
             SetStyle(ControlStyles.UserPaint Or ControlStyles.ResizeRedraw, True)
         End Sub
 
+        ''' <summary>A quick second press is one more press, as on a keypad.</summary>
+        Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
+            MyBase.OnDoubleClick(e)
+            OnClick(e)
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim r As Rectangle = ClientRectangle
             r.Inflate(-1, -1)
