@@ -60,7 +60,9 @@ Public Class ServiceTests
                 Ui.Run(Sub()
                            Dim message As SensePanelMoreItem = Row(main, Alice)
                            Dim mark As SensePanelItem = Row(main, If(read, "Mark as read", "Mark as unread"), message)
+                           Dim picture As Object = message.Thumbnail
                            Click(mark)
+                           Assert.NotSame(picture, message.Thumbnail)
                            Assert.Equal(If(read, "Mark as unread", "Mark as read"), mark.PrimaryText)
                            Assert.Equal(If(read, "Read", "Unread"), message.Children(0).Text)
                            ' A new fetch writes the service's state over the cache.
@@ -78,7 +80,9 @@ Public Class ServiceTests
             Ui.Run(Sub()
                        MenuClick(main, "Update")
                        Dim message As SensePanelMoreItem = Row(main, Alice)
+                       Click(Row(main, "Play", message))
                        Click(Row(main, "Delete Message", message))
+                       Assert.False(File.Exists(Path.Combine(Phone.AppDir, "cache", AliceId & ".mp3")))
                        Assert.False(message.Visible)
                        Assert.DoesNotContain(AliceId, File.ReadAllText(Phone.CacheFile("voicemail")))
                        MenuClick(main, "Update")

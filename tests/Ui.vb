@@ -44,7 +44,7 @@ Public Module Ui
     Private Sub CloseBoxes(ByVal sender As Object, ByVal e As EventArgs)
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If box.Modal Then
-                Boxes.Add(box.Controls.OfType(Of Label).First().Text)
+                Boxes.Add(If(box.Controls.OfType(Of Label).FirstOrDefault()?.Text, box.Text))
                 box.Close()
             End If
         Next
