@@ -155,7 +155,7 @@ Public Module Screens
     End Function
 
     Public Function Label(ByVal row As Object) As String
-        If TypeOf row Is StedySoft.SenseSDK.SensePanelItem Or TypeOf row Is StedySoft.SenseSDK.SensePanelMoreItem Then Return row.PrimaryText
+        If TypeOf row Is StedySoft.SenseSDK.SensePanelTextRow Then Return row.PrimaryText
         Return row.Text
     End Function
 End Module

@@ -142,9 +142,37 @@ Namespace StedySoft.SenseSDK
             MyBase.OnTextChanged(e)
             Invalidate()
         End Sub
+    End Class
+
+    ''' <summary>A row with a primary and a secondary text.</summary>
+    Public MustInherit Class SensePanelTextRow
+        Inherits SensePanelRow
+
+        Private primary As String = ""
+        Private secondary As String = ""
+
+        Public Property PrimaryText() As String
+            Get
+                Return primary
+            End Get
+            Set(ByVal value As String)
+                primary = value
+                Invalidate()
+            End Set
+        End Property
+
+        Public Property SecondaryText() As String
+            Get
+                Return secondary
+            End Get
+            Set(ByVal value As String)
+                secondary = value
+                Invalidate()
+            End Set
+        End Property
 
         ''' <summary>Draws the primary text in bold over the secondary text, which wraps.</summary>
-        Protected Sub DrawTexts(ByVal g As Graphics, ByVal primary As String, ByVal secondary As String, ByVal left As Integer, ByVal flags As TextFormatFlags)
+        Protected Sub DrawTexts(ByVal g As Graphics, ByVal left As Integer, ByVal flags As TextFormatFlags)
             Dim bold As New Font(Font, FontStyle.Bold)
             TextRenderer.DrawText(g, primary, bold, New Rectangle(left, 2, Width - left - 4, bold.Height), Color.Black, flags)
             TextRenderer.DrawText(g, secondary, Font, New Rectangle(left, 4 + bold.Height, Width - left - 4, Height - bold.Height - 6), Color.DimGray, flags Or TextFormatFlags.WordBreak)
@@ -153,10 +181,8 @@ Namespace StedySoft.SenseSDK
 
     ''' <summary>A row with two lines of text; a click raises OnClick.</summary>
     Public Class SensePanelItem
-        Inherits SensePanelRow
+        Inherits SensePanelTextRow
 
-        Private primary As String = ""
-        Private secondary As String = ""
 
         Public Shadows Event OnClick(ByVal sender As Object)
 
@@ -165,26 +191,6 @@ Namespace StedySoft.SenseSDK
         Public Property PrimaryTextLineHeight As DrawingCE.SenseAPIs.SenseFont.PanelTextLineHeight
         Public Property ShowSeparator As Boolean = True
 
-        Public Property PrimaryText() As String
-            Get
-                Return primary
-            End Get
-            Set(ByVal value As String)
-                primary = value
-                Invalidate()
-            End Set
-        End Property
-
-        Public Property SecondaryText() As String
-            Get
-                Return secondary
-            End Get
-            Set(ByVal value As String)
-                secondary = value
-                Invalidate()
-            End Set
-        End Property
-
         Protected Overrides Sub Clicked()
             RaiseEvent OnClick(Me)
         End Sub
@@ -192,17 +198,15 @@ Namespace StedySoft.SenseSDK
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim flags As TextFormatFlags = TextFormatFlags.Left
             If PrimaryTextAlignment = DrawingCE.SenseAPIs.SenseFont.PanelTextAlignment.Center Then flags = TextFormatFlags.HorizontalCenter
-            DrawTexts(e.Graphics, primary, secondary, 4, flags)
+            DrawTexts(e.Graphics, 4, flags)
             If ShowSeparator Then e.Graphics.DrawLine(Pens.LightGray, 0, Height - 1, Width, Height - 1)
         End Sub
     End Class
 
     ''' <summary>A row with a thumbnail whose Children show under it after a click.</summary>
     Public Class SensePanelMoreItem
-        Inherits SensePanelRow
+        Inherits SensePanelTextRow
 
-        Private primary As String = ""
-        Private secondary As String = ""
         Private picture As Image
         Friend Expanded As Boolean
         Public ReadOnly Children As ChildCollection
@@ -210,26 +214,6 @@ Namespace StedySoft.SenseSDK
         Public Sub New()
             Children = New ChildCollection(Me)
         End Sub
-
-        Public Property PrimaryText() As String
-            Get
-                Return primary
-            End Get
-            Set(ByVal value As String)
-                primary = value
-                Invalidate()
-            End Set
-        End Property
-
-        Public Property SecondaryText() As String
-            Get
-                Return secondary
-            End Get
-            Set(ByVal value As String)
-                secondary = value
-                Invalidate()
-            End Set
-        End Property
 
         Public Property Thumbnail() As Image
             Get
@@ -252,7 +236,7 @@ Namespace StedySoft.SenseSDK
                 e.Graphics.DrawImage(picture, 2, 4, Height - 8, Height - 8)
                 left = Height
             End If
-            DrawTexts(e.Graphics, primary, secondary, left, TextFormatFlags.Left)
+            DrawTexts(e.Graphics, left, TextFormatFlags.Left)
             TextRenderer.DrawText(e.Graphics, If(Expanded, "▲", "▼"), Font, New Point(Width - 16, 4), Color.Gray)
             e.Graphics.DrawLine(Pens.LightGray, 0, Height - 1, Width, Height - 1)
         End Sub
