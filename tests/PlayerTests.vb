@@ -24,6 +24,15 @@ Public Class PlayerTests
             Assert.Equal(2, Ui.Get(Function() CInt(main.MediaPlayer1.getState())))
             Ui.Run(Sub() Click(Button(main, ">/||")))
             Assert.Equal(3, Ui.Get(Function() CInt(main.MediaPlayer1.getState())))
+            ' The user drags the bar to the middle, then rewinds.
+            Ui.Run(Sub()
+                       Dim seek As SenseTrackbarControl = Bar(Of SenseTrackbarControl)(main).Single()
+                       seek.Value = 50
+                       Ui.Invoke(seek, "OnScroll", EventArgs.Empty)
+                   End Sub)
+            Ui.WaitFor(Function() Bar(Of SenseTrackbarControl)(main).Single().Value >= 50)
+            Ui.Run(Sub() Click(Button(main, "|<<")))
+            Ui.WaitFor(Function() Bar(Of SenseTrackbarControl)(main).Single().Value < 50)
             Assert.Empty(Ui.Boxes)
         End Using
     End Sub
