@@ -138,6 +138,12 @@ Namespace StedySoft.SenseSDK
         Protected Overridable Sub Clicked()
         End Sub
 
+        ''' <summary>A quick second tap is one more tap.</summary>
+        Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
+            MyBase.OnDoubleClick(e)
+            OnClick(e)
+        End Sub
+
         Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
             MyBase.OnTextChanged(e)
             Invalidate()
