@@ -14,6 +14,14 @@ Public Class ScreenTests
         Return sms.lstRecipients.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "=" & i.SubItems(1).Text).ToArray()
     End Function
 
+    ''' <summary>Logs in and opens the Dialer from the menu, once it has built its contact list.</summary>
+    Private Shared Function OpenDialer(ByVal phone As Phone) As Dialer
+        Dim main As Form1 = phone.LogIn()
+        Ui.Run(Sub() MenuClick(main, "Dialer"))
+        Ui.WaitFor(Function() List(main.gvDialer) IsNot Nothing)
+        Return main.gvDialer
+    End Function
+
     <Fact>
     Public Sub DialerKeypadAndBackspace()
         Using phone As New Phone
@@ -39,11 +47,8 @@ Public Class ScreenTests
     <Fact>
     Public Sub DialerContactsPutTheirNumberIn()
         Using phone As New Phone
-            Dim main As Form1 = phone.LogIn()
-            Ui.Run(Sub() MenuClick(main, "Dialer"))
-            Ui.WaitFor(Function() List(main.gvDialer) IsNot Nothing)
+            Dim dialer As Dialer = OpenDialer(phone)
             Ui.Run(Sub()
-                       Dim dialer As Dialer = main.gvDialer
                        Assert.Equal({"Adams, Alice", "Baker, Bob", "Miller, Mia", "Young, Yuri"}, Enumerable.Range(0, List(dialer).Count).Select(Function(i) Label(List(dialer).Item(i))))
                        Click(Row(dialer, "Adams, Alice"))
                        Assert.Equal("15552010001", dialer.lblDialNum.Text)
@@ -58,11 +63,8 @@ Public Class ScreenTests
     <Fact>
     Public Sub DialerHidesTheKeypadForLetterLinks()
         Using phone As New Phone
-            Dim main As Form1 = phone.LogIn()
-            Ui.Run(Sub() MenuClick(main, "Dialer"))
-            Ui.WaitFor(Function() List(main.gvDialer) IsNot Nothing)
+            Dim dialer As Dialer = OpenDialer(phone)
             Ui.Run(Sub()
-                       Dim dialer As Dialer = main.gvDialer
                        Dim padHeight As Integer = dialer.pnlDialPad.Height
                        Click(Key(dialer, "V"))
                        Assert.False(dialer.pnlNumPad.Visible)

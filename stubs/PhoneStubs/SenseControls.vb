@@ -2,8 +2,11 @@
 ' the members that ZENSADEX calls. Like the touch controls they replace, they take no keyboard focus.
 Namespace StedySoft.SenseSDK
 
-    ''' <summary>A push button; Click, MouseDown and MouseUp are the Control's own events.</summary>
-    Public Class SenseButtonControl
+    ''' <summary>
+    ''' What the painted touch controls share: no keyboard focus, a repaint when Text changes, and a
+    ''' quick second tap taken as one more tap, as on a keypad.
+    ''' </summary>
+    Public MustInherit Class SenseTouchControl
         Inherits Control
 
         Public Sub New()
@@ -11,11 +14,20 @@ Namespace StedySoft.SenseSDK
             SetStyle(ControlStyles.UserPaint Or ControlStyles.ResizeRedraw, True)
         End Sub
 
-        ''' <summary>A quick second press is one more press, as on a keypad.</summary>
         Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
             MyBase.OnDoubleClick(e)
             OnClick(e)
         End Sub
+
+        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+            MyBase.OnTextChanged(e)
+            Invalidate()
+        End Sub
+    End Class
+
+    ''' <summary>A push button; Click, MouseDown and MouseUp are the Control's own events.</summary>
+    Public Class SenseButtonControl
+        Inherits SenseTouchControl
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim r As Rectangle = ClientRectangle
@@ -23,11 +35,6 @@ Namespace StedySoft.SenseSDK
             e.Graphics.FillRectangle(Brushes.Gainsboro, r)
             e.Graphics.DrawRectangle(Pens.Gray, r)
             TextRenderer.DrawText(e.Graphics, Text, Font, r, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
-        End Sub
-
-        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-            MyBase.OnTextChanged(e)
-            Invalidate()
         End Sub
     End Class
 
@@ -38,11 +45,9 @@ Namespace StedySoft.SenseSDK
 
     ''' <summary>A title bar showing Text.</summary>
     Public Class SenseHeaderControl
-        Inherits Control
+        Inherits SenseTouchControl
 
         Public Sub New()
-            SetStyle(ControlStyles.Selectable, False)
-            SetStyle(ControlStyles.UserPaint Or ControlStyles.ResizeRedraw, True)
             BackColor = Color.DimGray
             ForeColor = Color.White
             Font = New Font(FontFamily.GenericSansSerif, 10, FontStyle.Bold)
@@ -50,11 +55,6 @@ Namespace StedySoft.SenseSDK
 
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, ForeColor, TextFormatFlags.Left Or TextFormatFlags.VerticalCenter)
-        End Sub
-
-        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-            MyBase.OnTextChanged(e)
-            Invalidate()
         End Sub
     End Class
 

@@ -96,15 +96,13 @@ Namespace StedySoft.SenseSDK
 
     ''' <summary>What every row of a SenseListControl shares: its list, the row holding it, and Visible.</summary>
     Public MustInherit Class SensePanelRow
-        Inherits Control
+        Inherits SenseTouchControl
 
         Friend List As SenseListControl
         Friend ParentItem As SensePanelMoreItem
         Private shown As Boolean = True
 
         Public Sub New()
-            SetStyle(ControlStyles.Selectable, False)
-            SetStyle(ControlStyles.UserPaint Or ControlStyles.ResizeRedraw, True)
             BackColor = Color.White
         End Sub
 
@@ -136,17 +134,6 @@ Namespace StedySoft.SenseSDK
         End Sub
 
         Protected Overridable Sub Clicked()
-        End Sub
-
-        ''' <summary>A quick second tap is one more tap.</summary>
-        Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
-            MyBase.OnDoubleClick(e)
-            OnClick(e)
-        End Sub
-
-        Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-            MyBase.OnTextChanged(e)
-            Invalidate()
         End Sub
     End Class
 
