@@ -858,8 +858,9 @@ Public Class googleVoice
 
 #Region "Voice Mail Saving and Playing"
     ''' <summary>
-    ''' Reads at most 100001 bytes, because Byte(100000) declares an upper bound. Only the bytes
-    ''' read are written. The result is "done" or the exception message.
+    ''' Reads the whole response in chunks of up to 100001 bytes, because Byte(100000) declares an
+    ''' upper bound, and writes it once all of it is read. The result is "done" or the exception
+    ''' message.
     ''' </summary>
     Private Function downloadFile(ByVal source As String, ByVal destination As String, Optional ByVal headers As String = "") As String
         Windows.Forms.Cursor.Current = Cursors.WaitCursor
@@ -878,24 +879,25 @@ Public Class googleVoice
 
             'Create a byte array with counter
             Dim buff As Byte() = New Byte(100000) {}
+            Dim received As MemoryStream = New MemoryStream
 
             'get the bytes to the local machine
             numBytesToRead = buff.Length() 'Set the bytes to read to the length of the byte array
             total = 0
 
             While numBytesToRead > 0
-                ' Read may return fewer bytes than asked for, so each chunk lands at offset total
-                ' until the buffer is full or the stream ends.
-                Dim n As Integer = respStream.Read(buff, total, numBytesToRead)
+                ' Read may return fewer bytes than asked for, so each chunk is kept in received
+                ' until the stream ends.
+                Dim n As Integer = respStream.Read(buff, 0, numBytesToRead)
 
                 If n = 0 Then
                     Exit While
                 End If
                 total += n
-                numBytesToRead -= n
+                received.Write(buff, 0, n)
             End While
             Dim saveFile As FileStream = New FileStream(destination, FileMode.Create, FileAccess.Write)
-            saveFile.Write(buff, 0, total)
+            saveFile.Write(received.ToArray(), 0, total)
             respStream.Close()
             saveFile.Close()
             Windows.Forms.Cursor.Current = Cursors.Default
