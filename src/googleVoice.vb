@@ -1012,7 +1012,7 @@ Public Class googleVoice
                                     reader.GetAttribute("note"), _
                                     reader.GetAttribute("star"), _
                                     reader.GetAttribute("labels"), _
-                                    reader.GetAttribute("Type"), _
+                                    reader.GetAttribute("type"), _
                                     reader.GetAttribute("children"), _
                                     reader.GetAttribute("gcmessagelocation"), _
                                     reader.GetAttribute("gcmessagetext"), _

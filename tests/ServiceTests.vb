@@ -25,6 +25,8 @@ Public Class ServiceTests
             Assert.Equal({"Baker, Bob", ""}, main.zensadex.sms.Cast(Of gvMessage).Select(Function(m) m.friendlyName))
             Assert.Contains("id-" & AliceId, File.ReadAllText(Phone.CacheFile("voicemail")))
             Assert.Contains("Great, see you there.", File.ReadAllText(Phone.CacheFile("sms")))
+            ' The messages read back from the cache keep their kind.
+            Assert.Equal({"2", "2", "2"}, main.zensadex.inboxCache.Cast(Of gvMessage).Select(Function(m) m.type))
             Ui.Run(Sub()
                        Dim shown As List(Of SensePanelRow) = Rows(main)
                        Assert.Equal("New", Label(shown(0)))
