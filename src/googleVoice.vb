@@ -415,10 +415,10 @@ Public Class googleVoice
 
 #Region "URL Encoding"
     ''' <summary>
-    ''' Characters in ALLOWED_PARAMETER_CHARACTERS, which include &amp; and =, are copied unchanged.
-    ''' A space becomes "+", and anything else becomes % plus its hex code, padded to two digits.
-    ''' For example, "a b@" becomes "a+b%40" and a tab becomes "%09". Empty input or any exception
-    ''' returns "".
+    ''' Characters in ALLOWED_PARAMETER_CHARACTERS are copied unchanged; &amp; and = are not among
+    ''' them, so a value can't end a form field. A space becomes "+", and anything else becomes % plus
+    ''' its hex code, padded to two digits. For example, "a b@" becomes "a+b%40" and a tab becomes
+    ''' "%09". Empty input or any exception returns "".
     ''' </summary>
     Function URLEncode(ByVal sRawURL As String) As String
         Try
@@ -451,7 +451,7 @@ Public Class googleVoice
         End Try
     End Function
     Private Const ALLOWED_PARAMETER_CHARACTERS As String = "1234567890" + _
-             "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz:/.?=_-$(){}~&"
+             "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz:/.?_-$(){}~"
 #End Region
 
 #Region "Google Voice Message and parsing"

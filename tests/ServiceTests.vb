@@ -132,13 +132,13 @@ Public Class ServiceTests
                        MenuClick(main, "Update")
                        ChoosePage(main, 1)
                        Click(Row(main, "Reply via GV SMS", Row(main, "Baker, Bob")))
-                       Find(Of TextBox)(main.smsForm, "txtSMSBody").Text = "Running late"
+                       Find(Of TextBox)(main.smsForm, "txtSMSBody").Text = "Running late & sorry"
                        Click(main.smsForm.Controls.Find("pnlBtnSend", True)(0).Controls(0))
                        MenuClick(main, "Update")
                    End Sub)
             Assert.Contains("Sent SMS to 1 recipient(s).", Ui.Boxes)
-            Assert.True(phone.Printed("SMS to 15552010002: Running late"))
-            Assert.Contains("text=""Running late""", File.ReadAllText(Phone.CacheFile("sms")))
+            Assert.True(phone.Printed("SMS to 15552010002: Running late & sorry"))
+            Assert.Contains("text=""Running late &amp; sorry""", File.ReadAllText(Phone.CacheFile("sms")))
         End Using
     End Sub
 
