@@ -359,7 +359,7 @@ Public Class Dialer
     ''' ignores case under the current culture. If nothing matches, the list does not move.
     ''' </summary>
     Private Sub scrollList(ByVal toSection1 As String, ByVal toSection2 As String)
-        For counter As Integer = 0 To contactList.Count()
+        For counter As Integer = 0 To contactList.Count() - 1
             ' Items are either SensePanelItem or SensePanelMoreItem; a failed cast to the first
             ' type falls through to the second.
             Try

@@ -149,7 +149,7 @@ Public Class Form1
 
         'initialize notifications
         Notification1.Caption = "[ZENSADEX] - New Messages"
-        Notification1.Icon = New Icon(New System.IO.StreamReader(APP_PATH & "/img/zensadex_icon.ico").BaseStream)
+        Notification1.Icon = New Icon(APP_PATH & "/img/zensadex_icon.ico")
         Notification1.Visible = False
 
         ' If signing in with the credentials throws, zensadex is built from the username alone and the
@@ -602,7 +602,8 @@ Public Class Form1
     Private Function measureString(ByVal aString As String)
         ' The 10x10 bitmap only supplies a Graphics to measure with. The result is the width of
         ' the text on one line at 6 pt, not its height.
-        Dim myGraphic As Graphics = Graphics.FromImage(New Bitmap(10, 10))
+        Dim myBitmap As New Bitmap(10, 10)
+        Dim myGraphic As Graphics = Graphics.FromImage(myBitmap)
 
         Dim myFont As Font
         Dim myStrSize As SizeF
@@ -611,6 +612,9 @@ Public Class Form1
         myFont = New Font(FontFamily.GenericSansSerif, 6)
         'get string lenght
         myStrSize = myPaintEventArgs.Graphics.MeasureString(aString, myFont)
+        myFont.Dispose()
+        myGraphic.Dispose()
+        myBitmap.Dispose()
         Return myStrSize.Width
     End Function
 

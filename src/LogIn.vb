@@ -15,20 +15,20 @@ Public Class LogIn
 
     Sub settingsRead()
         If System.IO.File.Exists(APP_PATH & "\Settings.xml") Then
-            Dim reader As New XmlTextReader(APP_PATH & "\Settings.xml")
-            reader.WhitespaceHandling = WhitespaceHandling.None
-            reader.MoveToContent()
-            Do While reader.Read()
-                Select Case reader.Name
-                    Case "username"
-                        username = reader.GetAttribute("value")
-                    Case "password"
-                        password = Decrypt(reader.GetAttribute("value"), "blowfish")
-                    Case "autologin"
-                        autologin = reader.GetAttribute("value")
-                End Select
-            Loop
-            reader.Close()
+            Using reader As New XmlTextReader(APP_PATH & "\Settings.xml")
+                reader.WhitespaceHandling = WhitespaceHandling.None
+                reader.MoveToContent()
+                Do While reader.Read()
+                    Select Case reader.Name
+                        Case "username"
+                            username = reader.GetAttribute("value")
+                        Case "password"
+                            password = Decrypt(reader.GetAttribute("value"), "blowfish")
+                        Case "autologin"
+                            autologin = reader.GetAttribute("value")
+                    End Select
+                Loop
+            End Using
         End If
     End Sub
     Public Function Decrypt(ByVal strText As String, ByVal sDecrKey As String) As String
@@ -47,7 +47,7 @@ Public Class LogIn
             Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
             Return encoding.GetString(ms.ToArray(), 0, ms.ToArray().Length)
         Catch ex As Exception
-            Return ex.Message
+            Return ""
         End Try
     End Function
 

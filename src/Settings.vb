@@ -58,7 +58,7 @@ Public Class Settings
             Dim encoding As System.Text.Encoding = System.Text.Encoding.UTF8
             Return encoding.GetString(ms.ToArray, 0, ms.ToArray.Length)
         Catch ex As Exception
-            Return ex.Message
+            Return ""
         End Try
     End Function
 
@@ -145,26 +145,26 @@ Public Class Settings
 
     Public Sub settingsRead()
         If File.Exists(creator.APP_PATH & "\Settings.xml") Then
-            Dim xmlr As New XmlTextReader(creator.APP_PATH & "\Settings.xml")
-            xmlr.WhitespaceHandling = WhitespaceHandling.None
-            xmlr.MoveToContent()
-            Dim na As String
-            While (xmlr.Read())
-                na = xmlr.Name
-                If na = "username" Then
-                    creator.username = xmlr.GetAttribute("value")
-                ElseIf na = "password" Then
-                    creator.password = Decrypt(xmlr.GetAttribute("value"), "blowfish")
-                ElseIf na = "phoneNum" Then
-                    creator.phoneNum = xmlr.GetAttribute("value")
-                ElseIf na = "zensadexNum" Then
-                    creator.zensadexNum = xmlr.GetAttribute("value")
-                ElseIf na = "updateIntvl" Then
-                    creator.updateIntvl = CInt(xmlr.GetAttribute("value"))
-                End If
+            Using xmlr As New XmlTextReader(creator.APP_PATH & "\Settings.xml")
+                xmlr.WhitespaceHandling = WhitespaceHandling.None
+                xmlr.MoveToContent()
+                Dim na As String
+                While (xmlr.Read())
+                    na = xmlr.Name
+                    If na = "username" Then
+                        creator.username = xmlr.GetAttribute("value")
+                    ElseIf na = "password" Then
+                        creator.password = Decrypt(xmlr.GetAttribute("value"), "blowfish")
+                    ElseIf na = "phoneNum" Then
+                        creator.phoneNum = xmlr.GetAttribute("value")
+                    ElseIf na = "zensadexNum" Then
+                        creator.zensadexNum = xmlr.GetAttribute("value")
+                    ElseIf na = "updateIntvl" Then
+                        creator.updateIntvl = CInt(xmlr.GetAttribute("value"))
+                    End If
 
-            End While
-            xmlr.Close()
+                End While
+            End Using
         End If
     End Sub
 
@@ -247,12 +247,14 @@ Public Class Settings
                         Case "zensadexNum"
                             inode.SetAttribute("value", txtStr.Text)
                             creator.zensadexNum = txtStr.Text
+                            creator.poo.unload()
                             creator.poo = New pooAccess(creator.zensadexNum, creator)
                     End Select
                     settingsRoot.AppendChild(inode)
                 End If
 
             Catch ex As Exception
+                creator.handleError(ex)
             End Try
         Next
 

@@ -232,7 +232,8 @@ Public Class SmsForm
     Private Sub addPushed(ByVal sender As Object, ByVal e As EventArgs)
         pnlContactList.Controls.Clear()
         ' The list is rebuilt from the contacts each time the screen opens, so it reflects current
-        ' contacts. The old list is removed from the panel first.
+        ' contacts. The old list is removed from the panel and disposed first.
+        If addContactList IsNot Nothing Then addContactList.Dispose()
         addContactList = contactList()
         pnlContactList.Controls.Add(addContactList)
         pnlContactListContainer.Visible = True
@@ -319,7 +320,7 @@ Public Class SmsForm
     Private Sub scrollList(ByVal toSection1 As String, ByVal toSection2 As String)
         ' Each item is tried first as a plain item and then as an expandable one. Failures of
         ' either cast are swallowed and the loop moves on.
-        For i As Integer = 0 To addContactList.Count
+        For i As Integer = 0 To addContactList.Count - 1
             Try
                 Dim item As SensePanelItem = addContactList.Item(i)
                 ' The comparison ignores case, so "a" matches "Alice". Only the first match is

@@ -947,15 +947,16 @@ Public Class googleVoice
             currPlaying = player.getUrl
 
             ' Only when this same file is already playing is nothing done. Otherwise the recording
-            ' is downloaded when missing and online, then played.
+            ' is downloaded when missing and online, then played; a failed download is reported.
             If cacheDest <> currPlaying Or playerWasReady = True Then
 
                 If Not File.Exists(cacheDest) Then
                     'file does not exist, so download it. (IF CONNECTED!)
                     If isConnected = True Then
                         Windows.Forms.Cursor.Current = Cursors.WaitCursor
-                        downloadFile(vmLoc, cacheDest, "Authorization: GoogleLogin auth=" + URLEncode(token))
+                        Dim downloaded As String = downloadFile(vmLoc, cacheDest, "Authorization: GoogleLogin auth=" + URLEncode(token))
                         Windows.Forms.Cursor.Current = Cursors.Default
+                        If downloaded <> "done" Then Throw New Exception(downloaded)
                     End If
                 End If
 

@@ -133,6 +133,7 @@ Public Class pooAccess
 
     Public Sub unload()
         poom.Dispose()
+        If smsCatcher IsNot Nothing Then smsCatcher.Dispose()
     End Sub
 #End Region
 

@@ -72,6 +72,8 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
         ''' is raised on that thread. Files already there at the start are old messages.
         ''' </summary>
         Public Class MessageInterceptor
+            Implements IDisposable
+
             Private ReadOnly folder As String = Environment.GetEnvironmentVariable("SMS_INBOX")
             Private ReadOnly seen As New HashSet(Of String)
             Private WithEvents poll As New Timer With {.Interval = 500}
@@ -93,6 +95,11 @@ Namespace Microsoft.WindowsMobile.PocketOutlook
                         RaiseEvent MessageReceived(Me, EventArgs.Empty)
                     End If
                 Next
+            End Sub
+
+            ''' <summary>Stops watching the folder.</summary>
+            Public Sub Dispose() Implements IDisposable.Dispose
+                poll.Dispose()
             End Sub
         End Class
 
