@@ -10,6 +10,8 @@ Public Class Settings
     Inherits System.Windows.Forms.Form
 
     Dim settingsList As SenseListControl
+    ' Log In's auto-login box has no row here, so Save writes it back as it was read.
+    Dim autologin As String
     Friend settingsControls As New ArrayList()
 
     Friend creator As Form1
@@ -161,6 +163,8 @@ Public Class Settings
                         creator.zensadexNum = xmlr.GetAttribute("value")
                     ElseIf na = "updateIntvl" Then
                         creator.updateIntvl = CInt(xmlr.GetAttribute("value"))
+                    ElseIf na = "autologin" Then
+                        autologin = xmlr.GetAttribute("value")
                     End If
 
                 End While
@@ -257,6 +261,10 @@ Public Class Settings
                 creator.handleError(ex)
             End Try
         Next
+
+        inode = xDoc.CreateElement("autologin")
+        inode.SetAttribute("value", autologin)
+        settingsRoot.AppendChild(inode)
 
         settingsDeclare = xDoc.CreateProcessingInstruction("xml", "version='1.0' encoding='UTF-8'")
         xDoc.InsertBefore(settingsDeclare, xDoc.ChildNodes(0))

@@ -190,6 +190,8 @@ Public Class ScreenTests
                    End Sub)
             Assert.Contains("Settings Saved", Ui.Boxes)
             Assert.DoesNotContain("letmein", File.ReadAllText(Path.Combine(Phone.AppDir, "Settings.xml")))
+            ' Log In's auto-login setting, which has no row on this screen, is kept.
+            Assert.Contains("<autologin value=""False"" />", File.ReadAllText(Path.Combine(Phone.AppDir, "Settings.xml")))
         End Using
     End Sub
 
