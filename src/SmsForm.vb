@@ -291,10 +291,11 @@ Public Class SmsForm
         If lstRecipients.Items.Count > 0 Then
             If Me.txtSMSBody.Text <> "" Then
                 For Each item As ListViewItem In lstRecipients.Items
-                    creator.zensadex.sendSMS(item.SubItems(1).Text, Me.txtSMSBody.Text)
-                    ' This counts calls that returned. If sendSMS throws, the loop stops, no
-                    ' summary is shown and the form is not cleared.
-                    success += 1
+                    ' This counts the sends that succeeded; a failed one has shown its error. If
+                    ' sendSMS throws, the loop stops, no summary is shown and the form is not cleared.
+                    If creator.zensadex.sendSMS(item.SubItems(1).Text, Me.txtSMSBody.Text) Then
+                        success += 1
+                    End If
                 Next
                 SenseAPIs.SenseMessageBox.Show("Sent SMS to " & success & " recipient(s).", "Info", SenseMessageBoxButtons.OK)
                 ' After a send, the recipients and the body are cleared.

@@ -151,9 +151,9 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
-    Public Sub NewSmsNeedsARecipientAndABody()
+    Public Sub NewSmsNeedsARecipientAndABodyAndCountsOnlyWhatWasSent()
         Using phone As New Phone
-            Dim main As Form1 = phone.LogIn()
+            Dim main As Form1 = phone.LogIn("wrong")
             Ui.Run(Sub()
                        MenuClick(main, "New SMS")
                        Dim sms As SmsForm = main.smsForm
@@ -162,8 +162,10 @@ Public Class ScreenTests
                        sms.lstRecipients.Items.Add(New ListViewItem({"Bob", "5552010002"}))
                        sms.txtSMSBody.Text = ""
                        Click(Key(sms, "Send"))
+                       sms.txtSMSBody.Text = "hello"
+                       Click(Key(sms, "Send"))
                    End Sub)
-            Assert.Equal({"Please add a recipient.", "Please create a message body."}, Ui.Boxes)
+            Assert.Equal({"Could not log in.", "Please add a recipient.", "Please create a message body.", "Not connected.", "Sent SMS to 0 recipient(s)."}, Ui.Boxes)
         End Using
     End Sub
 
