@@ -560,8 +560,8 @@ Public Class Form1
         Dim itm As StedySoft.SenseSDK.SensePanelItem = sender
 
         zensadex.playVoiceMail(itm.Tag, MediaPlayer1)
-        ' Once played, the recording is shown as cached; the label is set without checking.
-        itm.SecondaryText = "Cached Locally"
+        ' Once the recording is in the cache, the row shows it as cached.
+        If zensadex.vmCached(itm.Tag) Then itm.SecondaryText = "Cached Locally"
 
     End Sub
 

@@ -150,6 +150,12 @@ Public Class ServiceTests
                        MenuClick(main, "Update")
                        Dim play As SensePanelItem = Row(main, "Play", Row(main, Alice))
                        Assert.Equal("Must Download", play.SecondaryText)
+                       ' Offline, as after a failed sign-in, nothing is downloaded.
+                       Dim online As googleVoice = main.zensadex
+                       main.zensadex = New googleVoice(Phone.User)
+                       Click(play)
+                       Assert.Equal("Must Download", play.SecondaryText)
+                       main.zensadex = online
                        Click(play)
                        Assert.Equal("Cached Locally", play.SecondaryText)
                    End Sub)
