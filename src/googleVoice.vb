@@ -728,6 +728,9 @@ Public Class googleVoice
 
 
             'Done modifying inboxCache.
+        Else
+            ' An empty feed has no new messages either.
+            destination.Clear()
         End If
     End Sub
     ''' <summary>

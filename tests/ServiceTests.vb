@@ -87,11 +87,16 @@ Public Class ServiceTests
                        Assert.False(File.Exists(Path.Combine(Phone.AppDir, "cache", AliceId & ".mp3")))
                        Assert.False(message.Visible)
                        Assert.DoesNotContain(AliceId, File.ReadAllText(Phone.CacheFile("voicemail")))
+                       ' With every voicemail deleted, Update lists none under New.
+                       For Each name As String In {"Miller, Mia", "(555) 987-0123"}
+                           Click(Row(main, "Delete Message", Row(main, name)))
+                       Next
                        MenuClick(main, "Update")
                    End Sub)
             Assert.Contains("Message deleted", Ui.Boxes)
             Assert.DoesNotContain(AliceId, File.ReadAllText(Phone.CacheFile("voicemail")))
             Assert.DoesNotContain(main.zensadex.inbox.Cast(Of gvMessage), Function(m) m.id = AliceId)
+            Assert.Empty(main.zensadex.inbox)
         End Using
     End Sub
 
