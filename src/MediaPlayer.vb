@@ -3,7 +3,7 @@ Imports WMPLib
 Imports System.Reflection
 ''' <summary>
 ''' Audio player control with a trackbar that seeks in percent, plus rewind, play/pause and an audio
-''' path toggle via DynRilDll. In WMPLib, playState 3 is playing and 2 is paused.
+''' path toggle via DynRilDll.
 ''' </summary>
 Public Class MediaPlayer
 
@@ -25,7 +25,7 @@ Public Class MediaPlayer
     Public Declare Sub NetworkDeinit Lib "DynRilDll.dll" _
                             Alias "NetworkDeinit" ()
 
-    Public Declare Function SetAudioPath Lib "DynRILDll.dll" ( _
+    Public Declare Function SetAudioPath Lib "DynRilDll.dll" ( _
                              ByVal nPath As Integer) As Integer
 
     Public Declare Sub DebugMode Lib "DynRilDll.dll" ( _
@@ -102,7 +102,7 @@ Public Class MediaPlayer
     Public Sub play(ByVal file As String)
         If System.IO.File.Exists(file) Then
             Me.setHeadset(hSetOn)
-            If (player.playState = 3) Then
+            If (player.playState = WMPPlayState.wmppsPlaying) Then
                 player.controls.stop()
             End If
 
@@ -119,11 +119,10 @@ Public Class MediaPlayer
     ''' the trackbar and stops itself.
     ''' </summary>
     Private Sub tmrPos_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrPos.Tick
-        If (player.playState = 3) Or (player.playState = 2) Then
+        If (player.playState = WMPPlayState.wmppsPlaying) Or (player.playState = WMPPlayState.wmppsPaused) Then
             Me.playerPos.Enabled = True
             ' 30 s into 120 s of media gives 25.
-            Dim relPos As Double = player.controls.currentPosition / player.currentMedia.duration * 100
-            Me.playerPos.Value = relPos
+            Me.playerPos.Value = player.controls.currentPosition / player.currentMedia.duration * 100
         Else
             Me.setHeadset(False)
             Me.playerPos.Value = 0
@@ -136,13 +135,13 @@ Public Class MediaPlayer
     ''' Seeks to 0 while paused, then resumes only if playback was running before.
     ''' </summary>
     Private Sub btnRwdClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If (player.playState = 3) Or (player.playState = 2) Then
-            Dim pre As WMPPlayState = player.playState
+        If (player.playState = WMPPlayState.wmppsPlaying) Or (player.playState = WMPPlayState.wmppsPaused) Then
+            Dim previousState As WMPPlayState = player.playState
 
             player.controls.pause()
             player.controls.currentPosition = 0
 
-            If pre = 3 Then
+            If previousState = WMPPlayState.wmppsPlaying Then
                 player.controls.play()
             End If
 
@@ -152,7 +151,7 @@ Public Class MediaPlayer
     End Sub
 
     Private Sub btnFfClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If (player.playState = 3) Or (player.playState = 2) Then
+        If (player.playState = WMPPlayState.wmppsPlaying) Or (player.playState = WMPPlayState.wmppsPaused) Then
             player.controls.pause()
             player.controls.currentPosition = player.currentMedia.duration - 0.6
             player.controls.play()
@@ -176,7 +175,7 @@ Public Class MediaPlayer
             btn.Text = "HSet"
         End If
 
-        If player.playState = 3 Then
+        If player.playState = WMPPlayState.wmppsPlaying Then
             player.controls.pause()
             Me.setHeadset(hSetOn)
             player.controls.play()
@@ -187,7 +186,7 @@ Public Class MediaPlayer
     ''' Pausing routes audio to path 0, and resuming reapplies hSetOn.
     ''' </summary>
     Private Sub btnPlayClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If (player.playState = 3) Then
+        If (player.playState = WMPPlayState.wmppsPlaying) Then
             Me.setHeadset(False)
             player.controls.pause()
         Else
@@ -204,18 +203,17 @@ Public Class MediaPlayer
     ''' </summary>
     Private Sub changePos(ByVal sender As Object, ByVal value As Integer)
         Try
-            Dim pre As WMPPlayState = player.playState
+            Dim previousState As WMPPlayState = player.playState
 
             tmrPos.Enabled = False
 
             player.controls.pause()
 
 
-            Dim relPos As Double = player.currentMedia.duration * (value / 100)
-            player.controls.currentPosition = relPos
+            player.controls.currentPosition = player.currentMedia.duration * (value / 100)
 
 
-            If pre = 3 Then
+            If previousState = WMPPlayState.wmppsPlaying Then
                 player.controls.play()
             End If
             tmrPos.Enabled = True
