@@ -110,7 +110,6 @@ Public Class googleVoice
 
             Dim sr As StreamReader = New StreamReader(wResponse.GetResponseStream)
             Dim wResponseData As String = sr.ReadToEnd()
-            Dim headerColl As WebHeaderCollection = wResponse.Headers
 
 
             wResponse.Close()
@@ -123,7 +122,6 @@ Public Class googleVoice
 
 #Region "Google Voice API Calls"
     Private Sub logIn(ByVal username As String, ByVal password As String)
-        '1. log in
         Dim url As String = baseUrl + "/accounts/ClientLogin"
         Dim postData As String = "accountType=GOOGLE&Email=" + Me.URLEncode(username) + "&Passwd=" + URLEncode(password) + "&service=grandcentral&source=symelia-ZENSADEX-0.7.5"
         Dim wResponseData As String = makePOSTRequest(url, postData)
@@ -146,9 +144,7 @@ Public Class googleVoice
         Dim data As String = makeWebRequest(rnr_seUrl, "Authorization: GoogleLogin auth=" + URLEncode(token))
 
         'parse the data for the rnr_se value
-        Dim rnr_se As String = parseGetRnrSe(data)
-
-        Return rnr_se
+        Return parseGetRnrSe(data)
     End Function
     ''' <summary>
     ''' The value is taken as the text between the last two quotes of the match. For example,
@@ -159,14 +155,13 @@ Public Class googleVoice
         Try
             Dim rnrRegex As Regex = New Regex("name=""_rnr_se"" type=""hidden"" value=""([^""]*)""")
             Dim answer As Match = rnrRegex.Match(source)
-            Dim atLett As Integer = answer.Value.LastIndexOf("""")
+            Dim quotePos As Integer = answer.Value.LastIndexOf("""")
 
             'strip out the value field of the answer.
-            Dim fat As String = answer.Value.Substring(0, atLett)
-            atLett = fat.LastIndexOf("""")
+            Dim beforeLastQuote As String = answer.Value.Substring(0, quotePos)
+            quotePos = beforeLastQuote.LastIndexOf("""")
 
-            Dim rnr_se As String = fat.Substring(atLett + 1)
-            Return rnr_se
+            Return beforeLastQuote.Substring(quotePos + 1)
         Catch ex As Exception
             Form1.handleError(New Exception("Did not recieve _rnr_se!"))
             Return ""
@@ -230,18 +225,17 @@ Public Class googleVoice
                 Dim fs As FileStream = File.OpenRead(Form1.APP_PATH + cacheDest)
                 fs.Position = 0
                 doc.Load(fs)
-                Dim e As XmlElement = doc.DocumentElement
+                Dim root As XmlElement = doc.DocumentElement
                 ' The read stream is closed before the same file is deleted and rewritten below.
                 fs.Close()
                 fs.Dispose()
 
-                e = doc.DocumentElement
-                ' The id must already have an element in the cache file. Otherwise theLabels is
+                ' The id must already have an element in the cache file. Otherwise messageElement is
                 ' Nothing and the exception leaves this function, because this line is outside the
                 ' Try.
-                Dim theLabels As XmlElement = CType(e.GetElementsByTagName("id-" + id).Item(0), XmlElement)
-                theLabels.RemoveAttribute("isRead")
-                theLabels.SetAttribute("isRead", isRead.ToString)
+                Dim messageElement As XmlElement = CType(root.GetElementsByTagName("id-" + id).Item(0), XmlElement)
+                messageElement.RemoveAttribute("isRead")
+                messageElement.SetAttribute("isRead", isRead.ToString)
 
                 Try
                     If File.Exists(Form1.APP_PATH + cacheDest) Then
@@ -281,13 +275,12 @@ Public Class googleVoice
                 Dim fs As FileStream = File.OpenRead(Form1.APP_PATH + cacheDest)
                 fs.Position = 0
                 doc.Load(fs)
-                Dim e As XmlElement = doc.DocumentElement
+                Dim root As XmlElement = doc.DocumentElement
                 fs.Close()
                 fs.Dispose()
 
-                e = doc.DocumentElement
-                Dim theLabels As XmlElement = CType(e.GetElementsByTagName("id-" + id).Item(0), XmlElement)
-                e.RemoveChild(theLabels)
+                Dim messageElement As XmlElement = CType(root.GetElementsByTagName("id-" + id).Item(0), XmlElement)
+                root.RemoveChild(messageElement)
 
                 Try
                     If File.Exists(Form1.APP_PATH + cacheDest) Then
@@ -535,73 +528,69 @@ Public Class googleVoice
                         'start parsing out the labels
                         Dim position As Integer = data.LastIndexOf(":{") + 2
                         Dim length As Integer = data.Length - position
-                        Dim catstrolphie As String = data.Substring(position, length)
+                        Dim messageJson As String = data.Substring(position, length)
 
                         'lets deal with labels
-                        Dim labelsLoc As Integer = catstrolphie.IndexOf("""labels"":[""")
+                        Dim labelsLoc As Integer = messageJson.IndexOf("""labels"":[""")
                         ' The labels array is cut out before the split on ," because its items are
                         ' separated by "," and would otherwise turn into false fields.
                         ' labelsEndLoc is the first "]," in the piece.
-                        Dim labelsEndLoc As Integer = catstrolphie.IndexOf("],") + 2
+                        Dim labelsEndLoc As Integer = messageJson.IndexOf("],") + 2
                         Dim labelsLen As Integer = labelsEndLoc - labelsLoc
-                        Dim jsonLabels As String
 
                         If labelsLoc > 0 Then
-                            jsonLabels = catstrolphie.Substring(labelsLoc, labelsLen)
-                            catstrolphie = catstrolphie.Remove(labelsLoc, labelsLen)
+                            messageJson = messageJson.Remove(labelsLoc, labelsLen)
                         End If
 
 
                         'time to cleanout the quotes from each line
-                        Dim help As String = ""
                         ' Each field is split on ," and then on ": and the key and value are
                         ' stripped of quotes. For example, "displayNumber":"(555) 123-4567" gives
                         ' key displayNumber and value (555) 123-4567. A value that contains ," or
                         ' ": is cut at that point.
-                        Dim arrayToIterate As String() = Regex.Split(catstrolphie, ",""")
+                        Dim fields As String() = Regex.Split(messageJson, ",""")
 
-                        For Each y As String In arrayToIterate
-                            Dim xF As String() = Regex.Split(y, """:")
-                            Select Case xF(0).Trim(Chr(34))
+                        For Each field As String In fields
+                            Dim keyValue As String() = Regex.Split(field, """:")
+                            Select Case keyValue(0).Trim(Chr(34))
                                 Case "id"
-                                    id = xF(1).Trim(Chr(34))
-                                    help = id
+                                    id = keyValue(1).Trim(Chr(34))
                                 Case "phoneNumber"
-                                    GCphoneNumber = xF(1).Trim(Chr(34))
+                                    GCphoneNumber = keyValue(1).Trim(Chr(34))
                                 Case "displayNumber"
-                                    displayNumber = xF(1).Trim(Chr(34))
+                                    displayNumber = keyValue(1).Trim(Chr(34))
                                 Case "startTime"
-                                    startTime = xF(1).Trim(Chr(34))
+                                    startTime = keyValue(1).Trim(Chr(34))
                                 Case "displayStartDateTime"
-                                    displayStartDateTime = xF(1).Trim(Chr(34))
+                                    displayStartDateTime = keyValue(1).Trim(Chr(34))
                                 Case "displayStartTime"
-                                    displayStartTime = xF(1).Trim(Chr(34))
+                                    displayStartTime = keyValue(1).Trim(Chr(34))
                                 Case "relativeStartTime"
-                                    relativeStartTime = xF(1).Trim(Chr(34))
+                                    relativeStartTime = keyValue(1).Trim(Chr(34))
                                 Case "note"
-                                    note = xF(1).Trim(Chr(34))
+                                    note = keyValue(1).Trim(Chr(34))
                                 Case "star"
-                                    star = xF(1).Trim(Chr(34))
+                                    star = keyValue(1).Trim(Chr(34))
                                 Case "labels"
-                                    labels = xF(1).Trim(Chr(34))
+                                    labels = keyValue(1).Trim(Chr(34))
                                 Case "type"
-                                    type = xF(1).Trim(Chr(34))
+                                    type = keyValue(1).Trim(Chr(34))
                                 Case "children"
-                                    children = xF(1).Trim(Chr(34))
+                                    children = keyValue(1).Trim(Chr(34))
                                 Case "isRead"
-                                    If xF(1).Trim(Chr(34)) = "true" Then
+                                    If keyValue(1).Trim(Chr(34)) = "true" Then
                                         isRead = True
                                     Else
                                         isRead = False
                                     End If
                                 Case "isSpam"
-                                    If xF(1).Trim(Chr(34)) = "true" Then
+                                    If keyValue(1).Trim(Chr(34)) = "true" Then
                                         isSpam = True
                                     Else
                                         isSpam = False
                                     End If
                                 Case "isTrash"
-                                    If xF(1).Trim(Chr(34)) = "true" Then
+                                    If keyValue(1).Trim(Chr(34)) = "true" Then
                                         isTrash = True
                                     Else
                                         isTrash = False
@@ -626,77 +615,77 @@ Public Class googleVoice
 
 
                             'add node to the inboxCache in cache   
-                            Dim theLabels As XmlElement = inboxCache.CreateElement("id-" + id)
+                            Dim messageElement As XmlElement = inboxCache.CreateElement("id-" + id)
 
                             'now add proper attributes
-                            theLabels.SetAttribute("id", id)
-                            theLabels.SetAttribute("phoneNumber", GCphoneNumber)
-                            theLabels.SetAttribute("displayNumber", displayNumber)
-                            theLabels.SetAttribute("friendlyName", friendlyName)
-                            theLabels.SetAttribute("startTime", startTime)
-                            theLabels.SetAttribute("displayStartDateTime", displayStartDateTime)
-                            theLabels.SetAttribute("displayStartTime", displayStartTime)
-                            theLabels.SetAttribute("relativeStartTime", relativeStartTime)
-                            theLabels.SetAttribute("note", note)
-                            theLabels.SetAttribute("star", star)
-                            theLabels.SetAttribute("labels", labels)
-                            theLabels.SetAttribute("type", type)
-                            theLabels.SetAttribute("children", children)
-                            theLabels.SetAttribute("gcmessagelocation", htmlStrings(0))
-                            theLabels.SetAttribute("gcmessagetext", htmlStrings(1))
-                            theLabels.SetAttribute("isRead", isRead.ToString)
-                            theLabels.SetAttribute("isSpam", isSpam.ToString)
-                            theLabels.SetAttribute("isTrash", isTrash.ToString)
+                            messageElement.SetAttribute("id", id)
+                            messageElement.SetAttribute("phoneNumber", GCphoneNumber)
+                            messageElement.SetAttribute("displayNumber", displayNumber)
+                            messageElement.SetAttribute("friendlyName", friendlyName)
+                            messageElement.SetAttribute("startTime", startTime)
+                            messageElement.SetAttribute("displayStartDateTime", displayStartDateTime)
+                            messageElement.SetAttribute("displayStartTime", displayStartTime)
+                            messageElement.SetAttribute("relativeStartTime", relativeStartTime)
+                            messageElement.SetAttribute("note", note)
+                            messageElement.SetAttribute("star", star)
+                            messageElement.SetAttribute("labels", labels)
+                            messageElement.SetAttribute("type", type)
+                            messageElement.SetAttribute("children", children)
+                            messageElement.SetAttribute("gcmessagelocation", htmlStrings(0))
+                            messageElement.SetAttribute("gcmessagetext", htmlStrings(1))
+                            messageElement.SetAttribute("isRead", isRead.ToString)
+                            messageElement.SetAttribute("isSpam", isSpam.ToString)
+                            messageElement.SetAttribute("isTrash", isTrash.ToString)
                             ' "REQ SMS" marks an SMS thread. Its rows are stored as smsline
                             ' children, not as message text.
                             If Not htmlStrings(1) = "REQ SMS" Then
-                                theLabels.SetAttribute("isSMS", "0")
+                                messageElement.SetAttribute("isSMS", "0")
                             Else
-                                theLabels.SetAttribute("isSMS", "1")
+                                messageElement.SetAttribute("isSMS", "1")
                                 For Each line As String() In htmlStrings(2)
-                                    Dim smsLines As XmlElement = inboxCache.CreateElement("smsline")
-                                    smsLines.SetAttribute("fromNum", line(0))
-                                    smsLines.SetAttribute("timeStamp", line(1))
-                                    smsLines.SetAttribute("text", line(2))
-                                    theLabels.AppendChild(smsLines)
+                                    Dim smsLine As XmlElement = inboxCache.CreateElement("smsline")
+                                    smsLine.SetAttribute("fromNum", line(0))
+                                    smsLine.SetAttribute("timeStamp", line(1))
+                                    smsLine.SetAttribute("text", line(2))
+                                    messageElement.AppendChild(smsLine)
                                 Next
                             End If
-                            root.AppendChild(theLabels)
+                            root.AppendChild(messageElement)
                         Else
                             'simply update info in the XML cache
-                            Dim theLabels As XmlElement = CType(existsNodeElements.Item(0), XmlElement)
+                            Dim messageElement As XmlElement = CType(existsNodeElements.Item(0), XmlElement)
 
                             'now add proper attributes
-                            theLabels.SetAttribute("phoneNumber", GCphoneNumber)
-                            theLabels.SetAttribute("displayNumber", displayNumber)
-                            theLabels.SetAttribute("friendlyName", friendlyName)
-                            theLabels.SetAttribute("startTime", startTime)
-                            theLabels.SetAttribute("displayStartDateTime", displayStartDateTime)
-                            theLabels.SetAttribute("displayStartTime", displayStartTime)
-                            theLabels.SetAttribute("relativeStartTime", relativeStartTime)
-                            theLabels.SetAttribute("note", note)
-                            theLabels.SetAttribute("star", star)
-                            theLabels.SetAttribute("labels", labels)
-                            theLabels.SetAttribute("type", type)
-                            theLabels.SetAttribute("children", children)
-                            theLabels.SetAttribute("gcmessagelocation", htmlStrings(0))
-                            theLabels.SetAttribute("gcmessagetext", htmlStrings(1))
-                            theLabels.SetAttribute("isRead", isRead.ToString)
-                            theLabels.SetAttribute("isSpam", isSpam.ToString)
-                            theLabels.SetAttribute("isTrash", isTrash.ToString)
+                            messageElement.SetAttribute("phoneNumber", GCphoneNumber)
+                            messageElement.SetAttribute("displayNumber", displayNumber)
+                            messageElement.SetAttribute("friendlyName", friendlyName)
+                            messageElement.SetAttribute("startTime", startTime)
+                            messageElement.SetAttribute("displayStartDateTime", displayStartDateTime)
+                            messageElement.SetAttribute("displayStartTime", displayStartTime)
+                            messageElement.SetAttribute("relativeStartTime", relativeStartTime)
+                            messageElement.SetAttribute("note", note)
+                            messageElement.SetAttribute("star", star)
+                            messageElement.SetAttribute("labels", labels)
+                            messageElement.SetAttribute("type", type)
+                            messageElement.SetAttribute("children", children)
+                            messageElement.SetAttribute("gcmessagelocation", htmlStrings(0))
+                            messageElement.SetAttribute("gcmessagetext", htmlStrings(1))
+                            messageElement.SetAttribute("isRead", isRead.ToString)
+                            messageElement.SetAttribute("isSpam", isSpam.ToString)
+                            messageElement.SetAttribute("isTrash", isTrash.ToString)
                             If Not htmlStrings(1) = "REQ SMS" Then
-                                theLabels.SetAttribute("isSMS", "0")
+                                messageElement.SetAttribute("isSMS", "0")
                             Else
-                                theLabels.SetAttribute("isSMS", "1")
+                                messageElement.SetAttribute("isSMS", "1")
                                 ' Existing smsline children are cleared before the thread is
                                 ' written again, so repeated refreshes do not duplicate lines.
-                                theLabels.InnerXml = ""
+                                messageElement.InnerXml = ""
                                 For Each line As String() In htmlStrings(2)
-                                    Dim smsLines As XmlElement = inboxCache.CreateElement("smsline")
-                                    smsLines.SetAttribute("fromNum", line(0))
-                                    smsLines.SetAttribute("timeStamp", line(1))
-                                    smsLines.SetAttribute("text", line(2))
-                                    theLabels.AppendChild(smsLines)
+                                    Dim smsLine As XmlElement = inboxCache.CreateElement("smsline")
+                                    smsLine.SetAttribute("fromNum", line(0))
+                                    smsLine.SetAttribute("timeStamp", line(1))
+                                    smsLine.SetAttribute("text", line(2))
+                                    messageElement.AppendChild(smsLine)
                                 Next
                             End If
                         End If
@@ -743,15 +732,15 @@ Public Class googleVoice
         Dim htmlLines As ArrayList = New ArrayList
         Dim sms As ArrayList = New ArrayList
         Dim incSMS As Boolean = False
-        Dim h1 As StringReader = New StringReader(html)
+        Dim htmlReader As StringReader = New StringReader(html)
         Dim currLine As String
         Dim gcMessageLocation As String = ""
         Dim gcMessageText As String = ""
         Dim messageHtml As String = ""
         Dim counter As Integer = 0
 
-        While h1.Peek <> -1
-            currLine = h1.ReadLine
+        While htmlReader.Peek <> -1
+            currLine = htmlReader.ReadLine
             If currLine.Contains(id) Then
                 counter = 1
                 'found one, add the current one
@@ -761,7 +750,7 @@ Public Class googleVoice
 
                     ' ReadLine returns Nothing at the end of the html, and the Contains call then
                     ' throws. The caller's per-message Try catches it.
-                    currLine = h1.ReadLine
+                    currLine = htmlReader.ReadLine
                     'add lines with Div's until the next </div> line
                     If currLine.Contains("<div") Then
                         counter += 1
@@ -789,33 +778,33 @@ Public Class googleVoice
                         ' sets firstLine again, so the next row is read in another pass.
                         While firstLine = True
                             firstLine = False
-                            currLine = h1.ReadLine
+                            currLine = htmlReader.ReadLine
                             'this is a message to be displayed.
                             While Not currLine.Contains("</div>")
-                                currLine = h1.ReadLine
+                                currLine = htmlReader.ReadLine
                                 If currLine.Contains("<div class=""gc-message-sms-row"">") Then
                                     firstLine = True
 
-                                    currLine = h1.ReadLine 'caputres display number
+                                    currLine = htmlReader.ReadLine 'caputres display number
                                     If currLine.Contains("<span class=""gc-message-sms-from"">") Then
                                         incSMS = True
                                         ' String(3) has upper bound 3, so it holds four slots;
                                         ' only 0 to 2 are filled.
-                                        Dim x As String() = New String(3) {}
-                                        currLine = h1.ReadLine
+                                        Dim smsRow As String() = New String(3) {}
+                                        currLine = htmlReader.ReadLine
                                         ' The row's lines are read in a fixed order: sender, one
                                         ' skipped line, text, then time. The array is filled as 0
                                         ' = sender, 1 = time, 2 = text, which is the order the
                                         ' smsline attributes are written in.
-                                        x(0) = currLine.Trim().TrimEnd(":"c) 'reads the sender
-                                        currLine = h1.ReadLine ' captures text we need to read * not currently used.
-                                        currLine = h1.ReadLine
-                                        x(2) = stripHTML(currLine) 'captures text we need to put to a sms line.
-                                        currLine = h1.ReadLine 'Captures Time, we need to strip html out
-                                        x(1) = stripHTML(currLine)
-                                        x(1) = x(1).Trim
+                                        smsRow(0) = currLine.Trim().TrimEnd(":"c) 'reads the sender
+                                        currLine = htmlReader.ReadLine ' captures text we need to read * not currently used.
+                                        currLine = htmlReader.ReadLine
+                                        smsRow(2) = stripHTML(currLine) 'captures text we need to put to a sms line.
+                                        currLine = htmlReader.ReadLine 'Captures Time, we need to strip html out
+                                        smsRow(1) = stripHTML(currLine)
+                                        smsRow(1) = smsRow(1).Trim
 
-                                        sms.Add(x)
+                                        sms.Add(smsRow)
 
                                     End If
                                 End If
@@ -848,9 +837,9 @@ Public Class googleVoice
         'add data to collection to return.
         htmlLines.Add(gcMessageLocation)
         If incSMS = False Then
-            Dim x As String = stripHTML(gcMessageText)
+            Dim plainText As String = stripHTML(gcMessageText)
             ' Only &#39; is decoded; any other HTML entity stays in the text.
-            htmlLines.Add(x.Trim.Replace("&#39;", "'")) ' gets rid of white space and makes apostrophes correct.
+            htmlLines.Add(plainText.Trim.Replace("&#39;", "'")) ' gets rid of white space and makes apostrophes correct.
         Else
             htmlLines.Add("REQ SMS")
         End If
@@ -996,11 +985,11 @@ Public Class googleVoice
     ''' <summary>
     ''' A missing file leaves destination as it was, but it is still sorted and reversed.
     ''' </summary>
-    Private Sub xmlCacheToArrayList(ByVal sourse As String, ByRef destination As ArrayList)
-        If File.Exists(sourse) Then
+    Private Sub xmlCacheToArrayList(ByVal source As String, ByRef destination As ArrayList)
+        If File.Exists(source) Then
             'load source into arraylist
             destination.Clear()
-            Dim reader As XmlTextReader = New XmlTextReader(sourse) 'Create the reader object
+            Dim reader As XmlTextReader = New XmlTextReader(source) 'Create the reader object
             reader.MoveToContent()
             While reader.Read()
                 ' Only start tags of message elements create a message. Their end tags are
