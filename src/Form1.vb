@@ -510,7 +510,7 @@ Public Class Form1
     Public Sub handleError(ByVal e As Exception)
         Dim tmpCur As Cursor = Cursor.Current
         Cursor.Current = Cursors.Default
-        StedySoft.SenseSDK.DrawingCE.SenseAPIs.SenseMessageBox.Show(e.Message.ToString, "Error!")
+        StedySoft.SenseSDK.DrawingCE.SenseAPIs.SenseMessageBox.Show(e.Message, "Error!")
         Cursor.Current = tmpCur
     End Sub
 

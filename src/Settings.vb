@@ -187,7 +187,7 @@ Public Class Settings
             For Each f As String In Directory.GetFiles(creator.APP_PATH & "\cache\")
                 If f.EndsWith(".mp3") Then
                     Try : File.Delete(f)
-                    Catch e As Exception : SenseMessageBox.Show(e.Message.ToString, "Error!", SenseMessageBoxButtons.OK)
+                    Catch e As Exception : SenseMessageBox.Show(e.Message, "Error!", SenseMessageBoxButtons.OK)
                     End Try
                 End If
 
@@ -204,7 +204,7 @@ Public Class Settings
 
             For Each f As String In Directory.GetFiles(creator.APP_PATH & "\cache\")
                 Try : File.Delete(f)
-                Catch e As Exception : SenseMessageBox.Show(e.Message.ToString, "Error!", SenseMessageBoxButtons.OK)
+                Catch e As Exception : SenseMessageBox.Show(e.Message, "Error!", SenseMessageBoxButtons.OK)
                 End Try
             Next
             SenseMessageBox.Show("Cache cleared", "Info", SenseMessageBoxButtons.OK)

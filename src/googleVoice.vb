@@ -94,7 +94,7 @@ Public Class googleVoice
             wResponse.Close()
             Return wResponseData
         Catch ex As Exception
-            Return "Error: " + ex.Message.ToString
+            Return "Error: " + ex.Message
         End Try
     End Function
     Private Function makeWebRequest(ByVal url As String, Optional ByVal headers As String = "") As String
@@ -116,7 +116,7 @@ Public Class googleVoice
 
             Return wResponseData
         Catch ex As Exception
-            Return "Error: " + ex.Message.ToString
+            Return "Error: " + ex.Message
         End Try
     End Function
 
@@ -131,7 +131,7 @@ Public Class googleVoice
         ' token.
         If wResponseData.Contains("Auth=") Then
             'gets the token from the respose from google 
-            token = wResponseData.Substring(wResponseData.IndexOf("Auth=") + 5).TrimEnd(Chr(13), Chr(10))
+            token = wResponseData.Substring(wResponseData.IndexOf("Auth=") + 5).TrimEnd(ControlChars.Cr, ControlChars.Lf)
             ' rnr_se can only be fetched after token is set, because that page request sends the
             ' token. It is stored already URL-encoded, so later post bodies append it as is.
             rnr_se = URLEncode(GetRnrSe())
@@ -366,7 +366,7 @@ Public Class googleVoice
                     Form1.handleError(New Exception("No number received to call."))
                 End If
             Else
-                Form1.handleError(New Exception("You have not set your phone number." + Chr(13) + Chr(10) + "Please update your settings."))
+                Form1.handleError(New Exception("You have not set your phone number." + vbCrLf + "Please update your settings."))
             End If
         Else
             Form1.handleError(New Exception("Not connected."))
@@ -389,7 +389,7 @@ Public Class googleVoice
                     If res.Contains("ok"":true") Then
                         Return True
                     Else
-                        Form1.handleError(New Exception("On Num: " + number + Chr(13) + Chr(10) + "Got: " + res))
+                        Form1.handleError(New Exception("On Num: " + number + vbCrLf + "Got: " + res))
                         Return False
                     End If
                 Else
@@ -552,45 +552,45 @@ Public Class googleVoice
 
                         For Each field As String In fields
                             Dim keyValue As String() = Regex.Split(field, """:")
-                            Select Case keyValue(0).Trim(Chr(34))
+                            Select Case keyValue(0).Trim(ControlChars.Quote)
                                 Case "id"
-                                    id = keyValue(1).Trim(Chr(34))
+                                    id = keyValue(1).Trim(ControlChars.Quote)
                                 Case "phoneNumber"
-                                    GCphoneNumber = keyValue(1).Trim(Chr(34))
+                                    GCphoneNumber = keyValue(1).Trim(ControlChars.Quote)
                                 Case "displayNumber"
-                                    displayNumber = keyValue(1).Trim(Chr(34))
+                                    displayNumber = keyValue(1).Trim(ControlChars.Quote)
                                 Case "startTime"
-                                    startTime = keyValue(1).Trim(Chr(34))
+                                    startTime = keyValue(1).Trim(ControlChars.Quote)
                                 Case "displayStartDateTime"
-                                    displayStartDateTime = keyValue(1).Trim(Chr(34))
+                                    displayStartDateTime = keyValue(1).Trim(ControlChars.Quote)
                                 Case "displayStartTime"
-                                    displayStartTime = keyValue(1).Trim(Chr(34))
+                                    displayStartTime = keyValue(1).Trim(ControlChars.Quote)
                                 Case "relativeStartTime"
-                                    relativeStartTime = keyValue(1).Trim(Chr(34))
+                                    relativeStartTime = keyValue(1).Trim(ControlChars.Quote)
                                 Case "note"
-                                    note = keyValue(1).Trim(Chr(34))
+                                    note = keyValue(1).Trim(ControlChars.Quote)
                                 Case "star"
-                                    star = keyValue(1).Trim(Chr(34))
+                                    star = keyValue(1).Trim(ControlChars.Quote)
                                 Case "labels"
-                                    labels = keyValue(1).Trim(Chr(34))
+                                    labels = keyValue(1).Trim(ControlChars.Quote)
                                 Case "type"
-                                    type = keyValue(1).Trim(Chr(34))
+                                    type = keyValue(1).Trim(ControlChars.Quote)
                                 Case "children"
-                                    children = keyValue(1).Trim(Chr(34))
+                                    children = keyValue(1).Trim(ControlChars.Quote)
                                 Case "isRead"
-                                    If keyValue(1).Trim(Chr(34)) = "true" Then
+                                    If keyValue(1).Trim(ControlChars.Quote) = "true" Then
                                         isRead = True
                                     Else
                                         isRead = False
                                     End If
                                 Case "isSpam"
-                                    If keyValue(1).Trim(Chr(34)) = "true" Then
+                                    If keyValue(1).Trim(ControlChars.Quote) = "true" Then
                                         isSpam = True
                                     Else
                                         isSpam = False
                                     End If
                                 Case "isTrash"
-                                    If keyValue(1).Trim(Chr(34)) = "true" Then
+                                    If keyValue(1).Trim(ControlChars.Quote) = "true" Then
                                         isTrash = True
                                     Else
                                         isTrash = False
@@ -693,7 +693,7 @@ Public Class googleVoice
                         ' A bad message is reported and skipped. The rest are still parsed and the
                         ' cache is still saved. The id shown is the last one parsed, which may
                         ' belong to the previous message.
-                        Form1.handleError(New Exception("JSON Parse error." + Chr(13) + Chr(10) + "(ID: " + id + ")"))
+                        Form1.handleError(New Exception("JSON Parse error." + vbCrLf + "(ID: " + id + ")"))
                     End Try
                 End If
             Next
@@ -812,7 +812,7 @@ Public Class googleVoice
                             End While
 
                             If firstLine Then
-                                gcMessageText += Chr(13) + Chr(10)
+                                gcMessageText += vbCrLf
                             End If
                         End While
                     End If
@@ -896,7 +896,7 @@ Public Class googleVoice
             Return "done"
         Catch ex As Exception
             Windows.Forms.Cursor.Current = Cursors.Default
-            Return ex.Message.ToString
+            Return ex.Message
         End Try
     End Function
 
