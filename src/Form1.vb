@@ -293,42 +293,42 @@ Public Class Form1
         End Select
 
         For Each item As gvMessage In arrList
-            Dim mainPodd As New StedySoft.SenseSDK.SensePanelMoreItem
+            Dim messageItem As New StedySoft.SenseSDK.SensePanelMoreItem
             If item.friendlyName <> "" Then
-                mainPodd.PrimaryText = item.friendlyName
+                messageItem.PrimaryText = item.friendlyName
             Else
-                mainPodd.PrimaryText = item.displayNumber
+                messageItem.PrimaryText = item.displayNumber
             End If
 
-            mainPodd.SecondaryText = item.displayStartDateTime
+            messageItem.SecondaryText = item.displayStartDateTime
             ' Name and Tag hold the message id, which the play, read and delete items also carry.
-            mainPodd.Name = item.id
-            mainPodd.Tag = item.id
+            messageItem.Name = item.id
+            messageItem.Tag = item.id
 
             ' The Read/Unread divider is always the first child of a row, because
             ' updateFocusedListItem reads Children(0) to relabel it.
             If item.isRead Then
-                mainPodd.Thumbnail = oldTape
+                messageItem.Thumbnail = oldTape
                 Dim divider As StedySoft.SenseSDK.SensePanelDividerItem
                 divider = New StedySoft.SenseSDK.SensePanelDividerItem("listTitleRead", "Read")
-                mainPodd.Children.Add(divider)
+                messageItem.Children.Add(divider)
             Else
-                mainPodd.Thumbnail = newTape
+                messageItem.Thumbnail = newTape
                 Dim divider As StedySoft.SenseSDK.SensePanelDividerItem
                 divider = New StedySoft.SenseSDK.SensePanelDividerItem("listTitleUnread", "Unread")
-                mainPodd.Children.Add(divider)
+                messageItem.Children.Add(divider)
             End If
 
-            mainList.AddItem(mainPodd)
+            mainList.AddItem(messageItem)
 
-            Dim subPodd As New StedySoft.SenseSDK.SensePanelMoreItem
-            subPodd.PrimaryText = item.displayNumber
-            subPodd.SecondaryText = item.gcmessagelocation
+            Dim numberItem As New StedySoft.SenseSDK.SensePanelMoreItem
+            numberItem.PrimaryText = item.displayNumber
+            numberItem.SecondaryText = item.gcmessagelocation
             ' This Tag and the call and reply items below carry the phone number, which
             ' openDialer, googleCall and googleSMS read.
-            subPodd.Tag = item.phoneNumber
+            numberItem.Tag = item.phoneNumber
 
-            mainPodd.Children.Add(subPodd)
+            messageItem.Children.Add(numberItem)
             Dim button As StedySoft.SenseSDK.SensePanelItem
 
             'call via dialer
@@ -336,14 +336,14 @@ Public Class Form1
             button.PrimaryText = "Call via Cell"
             button.Tag = item.phoneNumber
             AddHandler button.OnClick, AddressOf openDialer
-            subPodd.Children.Add(button)
+            numberItem.Children.Add(button)
 
             'call via gv
             button = New StedySoft.SenseSDK.SensePanelItem
             button.PrimaryText = "Call via Google Voice"
             button.Tag = item.phoneNumber
             AddHandler button.OnClick, AddressOf googleCall
-            subPodd.Children.Add(button)
+            numberItem.Children.Add(button)
 
             'send via gv sms
             button = New StedySoft.SenseSDK.SensePanelItem
@@ -355,31 +355,31 @@ Public Class Form1
                 button.Name = item.displayNumber
             End If
             AddHandler button.OnClick, AddressOf googleSMS
-            subPodd.Children.Add(button)
+            numberItem.Children.Add(button)
 
             'date/time
             button = New StedySoft.SenseSDK.SensePanelItem
             button.PrimaryText = item.displayStartDateTime
             button.SecondaryText = item.relativeStartTime
-            mainPodd.Children.Add(button)
+            messageItem.Children.Add(button)
 
             'message text
             If item.gcmessagetext <> "REQ SMS" Then
-                Dim stringHeight As Integer
+                Dim stringWidth As Integer
                 Dim lines As Integer
 
                 button = New StedySoft.SenseSDK.SensePanelItem
 
-                stringHeight = measureString(item.gcmessagetext)
+                stringWidth = measureString(item.gcmessagetext)
 
                 button.PrimaryText = "Transcript:"
-                mainPodd.Children.Add(button)
+                messageItem.Children.Add(button)
 
                 ' measureString returns the width of the text on one line, so dividing by the item
                 ' width estimates how many lines it wraps to. VB rounds the Double into the
                 ' Integer. For example, 500 px of text on a 240 px item gives 2.08, so 2 lines and
                 ' 50 px more height.
-                lines = stringHeight / button.Width
+                lines = stringWidth / button.Width
                 button.PrimaryTextAlignment = StedySoft.SenseSDK.DrawingCE.SenseAPIs.SenseFont.PanelTextAlignment.Left
                 button.PrimaryTextLineHeight = StedySoft.SenseSDK.DrawingCE.SenseAPIs.SenseFont.PanelTextLineHeight.Single
                 button.SecondaryTextAlignment = StedySoft.SenseSDK.DrawingCE.SenseAPIs.SenseFont.PanelTextAlignment.Left
@@ -391,18 +391,18 @@ Public Class Form1
 
 
                 Dim divider As New StedySoft.SenseSDK.SensePanelDividerItem("smsHeader", "Conversation")
-                mainPodd.Children.Add(divider)
+                messageItem.Children.Add(divider)
 
                 For Each sms_line As String() In item.smslines
 
                     button = New StedySoft.SenseSDK.SensePanelItem
                     Dim outMsg As String = "From " & sms_line(0) & " at " & sms_line(1) & ":"
                     button.PrimaryText = outMsg
-                    Dim stringHeight As Integer = measureString(sms_line(2))
-                    mainPodd.Children.Add(button)
+                    Dim stringWidth As Integer = measureString(sms_line(2))
+                    messageItem.Children.Add(button)
                     ' Each sms line is {sender, time, text}. The item grows by the same rule as
                     ' the transcript.
-                    Dim lines As Integer = stringHeight / button.Width
+                    Dim lines As Integer = stringWidth / button.Width
                     button.PrimaryTextAlignment = StedySoft.SenseSDK.DrawingCE.SenseAPIs.SenseFont.PanelTextAlignment.Left
                     button.PrimaryTextLineHeight = StedySoft.SenseSDK.DrawingCE.SenseAPIs.SenseFont.PanelTextLineHeight.Single
                     button.SecondaryTextAlignment = StedySoft.SenseSDK.DrawingCE.SenseAPIs.SenseFont.PanelTextAlignment.Left
@@ -429,7 +429,7 @@ Public Class Form1
             End If
 
             button.Tag = item.id
-            mainPodd.Children.Add(button)
+            messageItem.Children.Add(button)
             AddHandler button.OnClick, AddressOf vmPlayClick
 
             'toggle read
@@ -444,7 +444,7 @@ Public Class Form1
                 button.PrimaryText = "Mark as read"
                 AddHandler button.OnClick, AddressOf markRead
             End If
-            mainPodd.Children.Add(button)
+            messageItem.Children.Add(button)
 
             'delete message
             button = New StedySoft.SenseSDK.SensePanelItem
@@ -453,7 +453,7 @@ Public Class Form1
             button.Tag = item.id
 
             AddHandler button.OnClick, AddressOf deleteMessage
-            mainPodd.Children.Add(button)
+            messageItem.Children.Add(button)
         Next
 
     End Sub
@@ -607,11 +607,10 @@ Public Class Form1
 
         Dim myFont As Font
         Dim myStrSize As SizeF
-        Dim myPaintEventArgs As New PaintEventArgs(myGraphic, New Rectangle(Me.Bounds.X, Me.Bounds.Y, Me.Bounds.Width, Me.Bounds.Height))
 
         myFont = New Font(FontFamily.GenericSansSerif, 6)
         'get string lenght
-        myStrSize = myPaintEventArgs.Graphics.MeasureString(aString, myFont)
+        myStrSize = myGraphic.MeasureString(aString, myFont)
         myFont.Dispose()
         myGraphic.Dispose()
         myBitmap.Dispose()
@@ -744,7 +743,6 @@ Public Class Form1
 
             If notifSMS > 0 Then
                 sb.Append("ZENSADEX has downloaded " & notifSMS & " new sms message(s). <br />")
-                newItms = True
             End If
 
             sb.Append("<input width='50px' height='50px' type='submit' value='View'>")
