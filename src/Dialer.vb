@@ -194,31 +194,30 @@ Public Class Dialer
         contactListLocal.MinimumMovement = 0
         contactListLocal.BeginUpdate()
         Dim contactList As ArrayList = creator.poo.getContactArrayList()
-        Dim counter As Integer = 0
+        Dim position As Integer = 0
         Dim contactItem As SensePanelItem
         For Each contactArr As String() In contactList
-            ' counter counts every source row, including rows that are left out, so item names
+            ' position counts every source row, including rows that are left out, so item names
             ' follow the position in the source list.
-            counter += 1
+            position += 1
             ' Rows with a count of zero or less add no item.
             If CDbl(contactArr(1)) > 0 Then
                 ' A count above one makes an expandable item: a divider with the name, then one
                 ' child per non-empty number.
                 If CDbl(contactArr(1)) > 1 Then
                     Dim moreitem As New SensePanelMoreItem()
-                    moreitem.Name = counter
+                    moreitem.Name = position
                     moreitem.PrimaryText = contactArr(0)
                     moreitem.SecondaryText = "Multiple Numbers"
                     Dim divItem As New SensePanelDividerItem(contactArr(0), contactArr(0))
                     moreitem.Children.Add(divItem)
-                    Dim countArr As Integer = contactArr.Count - 1
                     ' Children are named by their array index, starting at 2.
-                    For counter3 As Integer = 2 To countArr
-                        If Not contactArr(counter3) = "" Then
+                    For i As Integer = 2 To contactArr.Count - 1
+                        If Not contactArr(i) = "" Then
                             contactItem = New SensePanelItem
-                            contactItem.Name = counter3
-                            contactItem.PrimaryText = contactArr(counter3)
-                            contactItem.Tag = creator.poo.stripNaN(contactArr(counter3))
+                            contactItem.Name = i
+                            contactItem.PrimaryText = contactArr(i)
+                            contactItem.Tag = creator.poo.stripNaN(contactArr(i))
                             AddHandler contactItem.OnClick, AddressOf contactPushed
                             moreitem.Children.Add(contactItem)
                         End If
@@ -227,12 +226,11 @@ Public Class Dialer
                 Else
                     contactItem = New SensePanelItem
                     contactItem.PrimaryText = contactArr(0)
-                    contactItem.Name = counter
-                    Dim countArr As Integer = contactArr.Count - 1
-                    For counter3 As Integer = 2 To countArr
-                        If Not contactArr(counter3) = "" Then
-                            contactItem.SecondaryText = contactArr(counter3)
-                            contactItem.Tag = creator.poo.stripNaN(contactArr(counter3))
+                    contactItem.Name = position
+                    For i As Integer = 2 To contactArr.Count - 1
+                        If Not contactArr(i) = "" Then
+                            contactItem.SecondaryText = contactArr(i)
+                            contactItem.Tag = creator.poo.stripNaN(contactArr(i))
                             AddHandler contactItem.OnClick, AddressOf contactPushed
                             contactListLocal.AddItem(contactItem)
                             ' Only the first non-empty number is used. If all of them are empty,

@@ -92,13 +92,13 @@ Public Class SmsForm
         pnlBtnAdd.Controls.Add(pnlAddButton)
         AddHandler pnlAddButton.Click, AddressOf addPushed
 
-        Dim pnlAddNumpnlAddButton As New SenseButtonControl
-        With pnlAddNumpnlAddButton
+        Dim pnlAddNumberButton As New SenseButtonControl
+        With pnlAddNumberButton
             .Dock = DockStyle.Fill
             .Text = "Add #"
         End With
-        pnlAddNumber.Controls.Add(pnlAddNumpnlAddButton)
-        AddHandler pnlAddNumpnlAddButton.Click, AddressOf addNumPushed
+        pnlAddNumber.Controls.Add(pnlAddNumberButton)
+        AddHandler pnlAddNumberButton.Click, AddressOf addNumPushed
 
         Dim pnlRemButton As New SenseButtonControl
         With pnlRemButton
@@ -108,13 +108,13 @@ Public Class SmsForm
         pnlBtnRemove.Controls.Add(pnlRemButton)
         AddHandler pnlRemButton.Click, AddressOf remPushed
 
-        Dim pnlAddNumNumAddButton As New SenseButtonControl
-        With pnlAddNumNumAddButton
+        Dim pnlAddNumAddButton As New SenseButtonControl
+        With pnlAddNumAddButton
             .Dock = DockStyle.Fill
             .Text = "Add"
         End With
-        pnlBtnAddNum.Controls.Add(pnlAddNumNumAddButton)
-        AddHandler pnlAddNumNumAddButton.Click, AddressOf addNumAdd
+        pnlBtnAddNum.Controls.Add(pnlAddNumAddButton)
+        AddHandler pnlAddNumAddButton.Click, AddressOf addNumAdd
 
         '/ADD MESSAGE BUTTONS/
 
@@ -141,39 +141,39 @@ Public Class SmsForm
     End Sub
 
     Public Function contactList() As SenseListControl
-        Dim number As Integer
+        Dim position As Integer
         Dim list As New SenseListControl
         list.Dock = DockStyle.Fill
         ' A minimum movement of 0 lets any drag scroll the list.
         list.MinimumMovement = 0
         list.BeginUpdate()
         Dim MasterList As System.Collections.ArrayList = creator.poo.getContactArrayList()
-        For Each innerString As String() In MasterList
+        For Each contactArr As String() In MasterList
             ' This is the 1-based position in MasterList. Skipped entries still advance it, so the
             ' names of shown items can have gaps.
-            number += 1
+            position += 1
             ' Entries hold the name at index 0, a count at index 1 and numbers from index 2 on.
             ' The count is compared as a number, and entries with a count of zero are left out.
-            If innerString(1) > 0 Then
+            If contactArr(1) > 0 Then
                 ' Contacts with more than one number get an expandable item, with one child per
                 ' non-empty number. Tapping a child adds that single number.
-                If innerString(1) > 1 Then
+                If contactArr(1) > 1 Then
                     Dim multiContact As New SensePanelMoreItem
-                    multiContact.Name = number
-                    multiContact.PrimaryText = innerString(0)
+                    multiContact.Name = position
+                    multiContact.PrimaryText = contactArr(0)
                     multiContact.SecondaryText = "Multiple Numbers"
-                    Dim mainName As New SensePanelDividerItem(innerString(0), innerString(0))
+                    Dim mainName As New SensePanelDividerItem(contactArr(0), contactArr(0))
                     multiContact.Children.Add(mainName)
-                    For i = 2 To innerString.Count - 1
-                        If innerString(i) <> "" Then
+                    For i = 2 To contactArr.Count - 1
+                        If contactArr(i) <> "" Then
                             Dim item As New SensePanelItem
                             ' A child's Name is its index in the contact array, so the first
                             ' number is 2.
                             item.Name = i
-                            item.SecondaryText = innerString(i)
+                            item.SecondaryText = contactArr(i)
                             ' The contact name goes in Tag because contactPushed reads the name
                             ' from Tag, not from PrimaryText.
-                            item.Tag = innerString(0)
+                            item.Tag = contactArr(0)
                             AddHandler item.OnClick, AddressOf contactPushed
                             multiContact.Children.Add(item)
                         End If
@@ -182,15 +182,15 @@ Public Class SmsForm
                     list.AddItem(multiContact)
                 Else
                     Dim item As New SensePanelItem
-                    item.PrimaryText = innerString(0)
+                    item.PrimaryText = contactArr(0)
 
-                    item.Name = number
+                    item.Name = position
                     ' Only the first non-empty number is used. If every number is empty, the
                     ' contact never reaches the list.
-                    For i = 2 To innerString.Count - 1
-                        If innerString(i) <> "" Then
-                            item.SecondaryText = innerString(i)
-                            item.Tag = innerString(0)
+                    For i = 2 To contactArr.Count - 1
+                        If contactArr(i) <> "" Then
+                            item.SecondaryText = contactArr(i)
+                            item.Tag = contactArr(0)
                             AddHandler item.OnClick, AddressOf contactPushed
                             list.AddItem(item)
                             Exit For
@@ -245,12 +245,10 @@ Public Class SmsForm
     End Sub
 
     Private Sub remPushed(ByVal sender As Object, ByVal e As EventArgs)
-        Dim removeIndex As Integer
         Dim indices As New ArrayList
         For Each eachitem As ListViewItem In lstRecipients.Items
             If eachitem.Selected Then
-                removeIndex = eachitem.Index
-                indices.Add(removeIndex)
+                indices.Add(eachitem.Index)
             End If
         Next
         ' Indices are collected in ascending order and removed from the highest down. Removing a

@@ -41,16 +41,16 @@ Public Class pooAccess
     ''' searched first, by exact string equality.
     ''' </summary>
     Public Function findNameInPoom(ByVal number As String) As String
-        For Each Item As String() In poomCache
-            If (Item(0) = number) Then Return Item(1)
+        For Each cacheEntry As String() In poomCache
+            If (cacheEntry(0) = number) Then Return cacheEntry(1)
         Next
 
         For Each pimContact As Contact In poom.Contacts.Items
             ' Matches by substring on digit-only stored numbers. For example, "5551234" matches a
             ' stored "+1 (555) 1234", which strips to "15551234".
             If checkContactForNumber(pimContact, number) Then
-                Dim arrHTemp As String() = New String() {number, pimContact.FileAs}
-                poomCache.Add(arrHTemp)
+                Dim cacheEntry As String() = New String() {number, pimContact.FileAs}
+                poomCache.Add(cacheEntry)
                 Return pimContact.FileAs
             End If
         Next
@@ -78,46 +78,46 @@ Public Class pooAccess
         Dim contactList As ArrayList = New ArrayList
 
         For Each pimContact As Contact In poom.Contacts.Items
-            Dim arrHTemp As String() = New String(8) {}
-            arrHTemp(0) = pimContact.FileAs
-            arrHTemp(2) = pimContact.MobileTelephoneNumber
-            arrHTemp(3) = pimContact.HomeTelephoneNumber
-            arrHTemp(4) = pimContact.Home2TelephoneNumber
-            arrHTemp(5) = pimContact.CompanyTelephoneNumber
-            arrHTemp(6) = pimContact.BusinessTelephoneNumber
-            arrHTemp(7) = pimContact.Business2TelephoneNumber
+            Dim contactArr As String() = New String(8) {}
+            contactArr(0) = pimContact.FileAs
+            contactArr(2) = pimContact.MobileTelephoneNumber
+            contactArr(3) = pimContact.HomeTelephoneNumber
+            contactArr(4) = pimContact.Home2TelephoneNumber
+            contactArr(5) = pimContact.CompanyTelephoneNumber
+            contactArr(6) = pimContact.BusinessTelephoneNumber
+            contactArr(7) = pimContact.Business2TelephoneNumber
 
-            Dim i As Integer = 0
+            Dim numberCount As Integer = 0
 
             If pimContact.MobileTelephoneNumber <> "" Then
-                i = i + 1
+                numberCount = numberCount + 1
             End If
 
             If pimContact.HomeTelephoneNumber <> "" Then
-                i = i + 1
+                numberCount = numberCount + 1
             End If
 
             If pimContact.Home2TelephoneNumber <> "" Then
-                i = i + 1
+                numberCount = numberCount + 1
             End If
 
             If pimContact.CompanyTelephoneNumber <> "" Then
-                i = i + 1
+                numberCount = numberCount + 1
             End If
 
             If pimContact.BusinessTelephoneNumber <> "" Then
-                i = i + 1
+                numberCount = numberCount + 1
             End If
 
             If pimContact.Business2TelephoneNumber <> "" Then
-                i = i + 1
+                numberCount = numberCount + 1
             End If
 
             ' The count is stored as text. A contact with only mobile and business numbers gives
             ' "2".
-            arrHTemp(1) = i
+            contactArr(1) = numberCount
 
-            contactList.Add(arrHTemp)
+            contactList.Add(contactArr)
         Next
 
         Return contactList
