@@ -92,12 +92,12 @@ Public Class LogIn
             Dim xmlSettingNode As XmlElement = xmlSettingsDoc.CreateElement("username")
             xmlSettingNode.SetAttribute("value", stxtUname.Text)
 
-            Dim tempDoc As XmlNode
+            Dim existingNode As XmlNode
             Dim inUse As Boolean = False
             For s As Integer = 0 To xmlSettingsRoot.ChildNodes.Count - 1
-                tempDoc = xmlSettingsRoot.ChildNodes.Item(s)
-                If tempDoc.Name = "username" Then
-                    xmlSettingsRoot.ReplaceChild(xmlSettingNode, tempDoc)
+                existingNode = xmlSettingsRoot.ChildNodes.Item(s)
+                If existingNode.Name = "username" Then
+                    xmlSettingsRoot.ReplaceChild(xmlSettingNode, existingNode)
                     inUse = True
                     Exit For
                 End If
@@ -112,9 +112,9 @@ Public Class LogIn
             xmlSettingNode.SetAttribute("value", Encrypt(stxtPass.Text, "blowfish"))
 
             For s As Integer = 0 To xmlSettingsRoot.ChildNodes.Count - 1
-                tempDoc = xmlSettingsRoot.ChildNodes.Item(s)
-                If tempDoc.Name = "password" Then
-                    xmlSettingsRoot.ReplaceChild(xmlSettingNode, tempDoc)
+                existingNode = xmlSettingsRoot.ChildNodes.Item(s)
+                If existingNode.Name = "password" Then
+                    xmlSettingsRoot.ReplaceChild(xmlSettingNode, existingNode)
                     inUse = True
                     Exit For
                 End If
@@ -129,9 +129,9 @@ Public Class LogIn
             xmlSettingNode.SetAttribute("value", chkAutologin.Checked.ToString)
 
             For s As Integer = 0 To xmlSettingsRoot.ChildNodes.Count - 1
-                tempDoc = xmlSettingsRoot.ChildNodes.Item(s)
-                If tempDoc.Name = "autologin" Then
-                    xmlSettingsRoot.ReplaceChild(xmlSettingNode, tempDoc)
+                existingNode = xmlSettingsRoot.ChildNodes.Item(s)
+                If existingNode.Name = "autologin" Then
+                    xmlSettingsRoot.ReplaceChild(xmlSettingNode, existingNode)
                     inUse = True
                     Exit For
                 End If

@@ -126,19 +126,19 @@ Public Class Settings
         AddHandler saveBtn.OnClick, AddressOf settingsSave
         settingsList.AddItem(saveBtn)
 
-        Dim clrVC As New SensePanelItem
-        clrVC.Name = "clrVC"
-        clrVC.PrimaryText = "Clear voice cache"
-        clrVC.SecondaryText = "Delete downloaded voicemail"
-        AddHandler clrVC.OnClick, AddressOf clearVoiceCache
-        settingsList.AddItem(clrVC)
+        Dim clearBtn As New SensePanelItem
+        clearBtn.Name = "clrVC"
+        clearBtn.PrimaryText = "Clear voice cache"
+        clearBtn.SecondaryText = "Delete downloaded voicemail"
+        AddHandler clearBtn.OnClick, AddressOf clearVoiceCache
+        settingsList.AddItem(clearBtn)
 
-        clrVC = New SensePanelItem
-        clrVC.Name = "clrAC"
-        clrVC.PrimaryText = "Clear cache"
-        clrVC.SecondaryText = "Delete all downloaded content"
-        AddHandler clrVC.OnClick, AddressOf clearCache
-        settingsList.AddItem(clrVC)
+        clearBtn = New SensePanelItem
+        clearBtn.Name = "clrAC"
+        clearBtn.PrimaryText = "Clear cache"
+        clearBtn.SecondaryText = "Delete all downloaded content"
+        AddHandler clearBtn.OnClick, AddressOf clearCache
+        settingsList.AddItem(clearBtn)
 
         settingsList.EndUpdate()
 
@@ -220,37 +220,37 @@ Public Class Settings
         Dim settingsRoot As XmlElement = xDoc.CreateElement("Settings")
         xDoc.AppendChild(settingsRoot)
 
-        Dim numCud As SensePanelNumericItem
-        Dim txtStr As SensePanelTextboxItem
+        Dim numericItem As SensePanelNumericItem
+        Dim textItem As SensePanelTextboxItem
 
         For j As Integer = 0 To (settingsControls.Count - 1)
             Try
 
                 If TypeOf (settingsControls(j)) Is SensePanelNumericItem Then
-                    numCud = DirectCast(settingsControls(j), SensePanelNumericItem)
-                    inode = xDoc.CreateElement(CStr(numCud.Tag))
-                    inode.SetAttribute("value", CStr(numCud.Value))
-                    creator.updateIntvl = numCud.Value
+                    numericItem = DirectCast(settingsControls(j), SensePanelNumericItem)
+                    inode = xDoc.CreateElement(CStr(numericItem.Tag))
+                    inode.SetAttribute("value", CStr(numericItem.Value))
+                    creator.updateIntvl = numericItem.Value
                     settingsRoot.AppendChild(inode)
 
                 ElseIf TypeOf (settingsControls(j)) Is SensePanelTextboxItem Then
-                    txtStr = DirectCast(settingsControls(j), SensePanelTextboxItem)
-                    inode = xDoc.CreateElement(CStr(txtStr.Tag))
+                    textItem = DirectCast(settingsControls(j), SensePanelTextboxItem)
+                    inode = xDoc.CreateElement(CStr(textItem.Tag))
 
-                    Select Case txtStr.Tag
+                    Select Case textItem.Tag
                         Case "username"
-                            inode.SetAttribute("value", txtStr.Text)
-                            creator.username = txtStr.Text
+                            inode.SetAttribute("value", textItem.Text)
+                            creator.username = textItem.Text
                         Case "password"
-                            inode.SetAttribute("value", Encrypt(txtStr.Text, "blowfish"))
-                            creator.password = txtStr.Text
+                            inode.SetAttribute("value", Encrypt(textItem.Text, "blowfish"))
+                            creator.password = textItem.Text
                         Case "phoneNum"
-                            inode.SetAttribute("value", txtStr.Text)
-                            creator.phoneNum = txtStr.Text
+                            inode.SetAttribute("value", textItem.Text)
+                            creator.phoneNum = textItem.Text
                             creator.zensadex.phoneNum = creator.phoneNum
                         Case "zensadexNum"
-                            inode.SetAttribute("value", txtStr.Text)
-                            creator.zensadexNum = txtStr.Text
+                            inode.SetAttribute("value", textItem.Text)
+                            creator.zensadexNum = textItem.Text
                             creator.poo.unload()
                             creator.poo = New pooAccess(creator.zensadexNum, creator)
                     End Select
