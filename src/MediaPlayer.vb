@@ -34,7 +34,7 @@ Public Class MediaPlayer
 #End Region
 
 
-#Region " CONSTRUCOR "
+#Region " CONSTRUCTOR "
 
     ''' <summary>
     ''' Initialize Audiosystem, Buttons, Trackbar, Timer...

@@ -19,7 +19,7 @@ Public Class pooAccess
 #End Region
 
 
-#Region " CONSTRUCOR "
+#Region " CONSTRUCTOR "
 
     ''' <summary>
     ''' A myNumber of "0" disables SMS interception. Any other value needs a non-null sender, whose
